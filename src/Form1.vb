@@ -257,13 +257,13 @@ Public Class Form1
         Dim cBadge As String
         Dim ArrayRighe() As String
         Dim contatore As Short
-        ' On first use, the chosen folder's elenco.csv and Riepilogo.txt are copied into a
+        ' On first use, the chosen folder's Elenco.csv and Riepilogo.txt are copied into a
         ' GiorniPresenze folder under the application. Later runs reuse that copy as it is.
         If System.IO.Directory.Exists(Application.StartupPath & "\GiorniPresenze") Then
             'gia esiste 
         Else
             System.IO.Directory.CreateDirectory(Application.StartupPath & "\GiorniPresenze")
-            File.Copy(TextBox1.Text & "\elenco.csv", Application.StartupPath & "\GiorniPresenze\elenco.csv")
+            File.Copy(TextBox1.Text & "\Elenco.csv", Application.StartupPath & "\GiorniPresenze\Elenco.csv")
             File.Copy(TextBox1.Text & "\Riepilogo.txt", Application.StartupPath & "\GiorniPresenze\Riepilogo.txt")
         End If
         ' From here on TextBox1 points at the local copy, so elen, esegui and the report readers
@@ -552,7 +552,7 @@ Public Class Form1
                 ' line.
                 If Not File.Exists(file2) And giaessente = False Then
                     Dim scrive As New StreamWriter(file2)
-                    scrive.WriteLine(ccod & ";" & cAnno)
+                    scrive.Write(ccod & ";" & cAnno & vbCrLf)
                     scrive.Close()
                     rigapass = 1
                 ElseIf giaessente = False Then
@@ -796,7 +796,7 @@ Public Class Form1
                         Dim qsqll As String = "SELECT * FROM Elenco WHERE Codice = '" & Replace(codiceEditta(0), "'", "''") & "'"
                         Dim ds As New DataSet
 
-                        ds = GestioneDB.Seleziona(qsqll, TextBox1.Text & "\DB.s3db", "")
+                        ds = GestioneDB.Seleziona(qsqll, TextBox1.Text & "\db.s3db", "")
                         Dim codEditta As String
                         codEditta = ds.Tables(0).Rows(0).Item(3).ToString
                         ' Elenco's second column must contain "_" to supply both parts written to
@@ -1386,7 +1386,7 @@ Public Class Form1
         Dim qsqll As String = "SELECT * FROM [Elenco] WHERE Codice = '" & Replace(codicelav, "'", "''") & "'"
         Dim ds As DataSet
 
-        ds = GestioneDB.Seleziona(qsqll, file & "\DB.s3db", "")
+        ds = GestioneDB.Seleziona(qsqll, file & "\db.s3db", "")
         Try
             ' The category is also left in categor, which creaCsv reads right after this call.
             categor = ds.Tables(0).Rows(0).Item(4).ToString()
@@ -1394,7 +1394,7 @@ Public Class Form1
             Dim qqqq As String = "SELECT * FROM [Costi] WHERE Categoria = '" & Replace(ds.Tables(0).Rows(0).Item(4).ToString, "'", "''") & "'"
 
             Dim dds As DataSet
-            dds = GestioneDB.Seleziona(qqqq, file & "\DB.s3db", "")
+            dds = GestioneDB.Seleziona(qqqq, file & "\db.s3db", "")
 
             tot = tot * (dds.Tables(0).Rows(0).Item(1).ToString)
             tot = tot / 3600

@@ -9,19 +9,19 @@ Public Class Form6
         For i = 0 To Form1.ComboBox7.Items.Count - 1
             CategoriaTextBox.Items.Add(Form1.ComboBox7.Items(i))
         Next
-        If GestioneDB.controlla("SELECT * FROM [Costi]", destinazione & "\DB.s3db") = True Then
+        If GestioneDB.controlla("SELECT * FROM [Costi]", destinazione & "\db.s3db") = True Then
             aggiorna()
         Else
             Dim stringa As String
             stringa = "CREATE TABLE [Costi] ([Categoria] vARCHAR(20) NOT NULL , [Costo] numeric NOT NULL);"
-            GestioneDB.Aggiorna(stringa, destinazione & "\DB.s3db", "")
+            GestioneDB.Aggiorna(stringa, destinazione & "\db.s3db", "")
             aggiorna()
         End If
     End Sub
 
     Public Sub aggiorna()
         Try
-            anniset = GestioneDB.Seleziona("SELECT * FROM [" & nomeTabella & "]", destinazione & "\DB.s3db", "")
+            anniset = GestioneDB.Seleziona("SELECT * FROM [" & nomeTabella & "]", destinazione & "\db.s3db", "")
             DataGridView1.DataSource = anniset.Tables(0)
             DataGridView1.AutoResizeColumns()
         Catch ex As Exception
@@ -51,7 +51,7 @@ Public Class Form6
         Dim stringa As String
         Try
             stringa = "DELETE FROM [" & nomeTabella & "] WHERE ([" & DataGridView1.Columns(0).HeaderText & "] = '" & Rimpiazza(TrovaText(DataGridView1.Columns(0).HeaderText)) & "')"
-            GestioneDB.Aggiorna(stringa, destinazione & "\DB.s3db", "")
+            GestioneDB.Aggiorna(stringa, destinazione & "\db.s3db", "")
             aggiorna()
         Catch ex As Exception
         End Try
@@ -69,11 +69,11 @@ Public Class Form6
         Catch ex As Exception
         End Try
         If trovato = True Then
-            GestioneDB.Aggiorna(stringaUpdate, destinazione & "\DB.s3db", "")
+            GestioneDB.Aggiorna(stringaUpdate, destinazione & "\db.s3db", "")
             MsgBox("Dati aggiornati correttamente")
             aggiorna()
         Else
-            GestioneDB.Aggiorna(stringaInsert, destinazione & "\DB.s3db", "")
+            GestioneDB.Aggiorna(stringaInsert, destinazione & "\db.s3db", "")
             MsgBox("Dati aggiornati correttamente")
             aggiorna()
         End If
