@@ -1367,7 +1367,7 @@ Public Class Form1
         End Try
 12:
         If CheckBox3.Checked = True Then
-            recuperaCriptati()
+            imposta()
         End If
 
     End Sub
@@ -1943,7 +1943,7 @@ Public Class Form1
         End If
         creaCsv()
         Dim leggiTotali As New StreamReader(Application.StartupPath & "\Riepiloghi\" & ComboBox1.Text & ComboBox2.Text & ".csv")
-        Dim contatorefino As Short = 0
+        Dim contatorefino As Short = 31
         Dim finoaqgiorno As Short
         Do
             If IsDate(contatorefino & "/" & ComboBox2.Text & "/" & ComboBox1.Text) Then
