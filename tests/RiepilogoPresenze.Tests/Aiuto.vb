@@ -33,6 +33,7 @@ Friend Module Aiuto
         File.WriteAllText(Path.Combine(App, "sb.txt"), "")
         Messaggi.Clear()
         AlDialogo = Nothing
+        inRisposta = False
         Dim errore As Exception = Nothing
         Dim filo As New Thread(Sub()
                                    Try
@@ -54,6 +55,8 @@ Friend Module Aiuto
         If errore IsNot Nothing Then Throw New Exception(errore.Message, errore)
     End Sub
 
+    Private inRisposta As Boolean
+
     Private Sub Rispondi(ByVal sender As Object, ByVal e As EventArgs)
         For Each f As Form In Application.OpenForms.Cast(Of Form)().ToArray()
             If Not f.Visible Then Continue For
@@ -62,8 +65,13 @@ Friend Module Aiuto
                 Messaggi.Add(CStr(f.GetType().GetField("msgbox_text", campi).GetValue(f)))
                 ' Il primo pulsante è OK, o Sì nelle domande.
                 CType(f.GetType().GetField("buttons", campi).GetValue(f), Button())(0).PerformClick()
-            ElseIf f.Modal AndAlso AlDialogo IsNot Nothing Then
-                AlDialogo(f)
+            ElseIf f.Modal AndAlso AlDialogo IsNot Nothing AndAlso Not inRisposta Then
+                ' Fuori dal Tick, perché un MsgBox aperto dalla risposta abbia a sua volta risposta.
+                inRisposta = True
+                f.BeginInvoke(Sub()
+                                  AlDialogo(f)
+                                  inRisposta = False
+                              End Sub)
             End If
         Next
     End Sub
@@ -78,6 +86,37 @@ Friend Module Aiuto
         GestioneDB.Aggiorna(File.ReadAllText(Path.Combine(App, "ELENCO.sql")), Path.Combine(cartella, "db.s3db"), "")
         Inserisci(cartella, "000001", "Rossi_Mario", "", "D01", "Operai", "Turno A")
         Inserisci(cartella, "000002", "Bianchi_Luca", "", "D02", "Impiegati", "Turno B")
+        Return cartella
+    End Function
+
+    ''' <summary>
+    ''' Aprile 2014 (l'1 è martedì): turno spezzato e turno di notte l'1, una timbratura sola il 2,
+    ''' secondi il 7 (lunedì); due commesse.
+    ''' </summary>
+    Function CartellaAprile() As String
+        Dim cartella As String = NuovaCartella()
+        Giorno(cartella, "2014-04", 1, "000001;08:00:00;12:00:00;13:00:00;17:00:00", "000002;22:00:00;06:00:00")
+        Giorno(cartella, "2014-04", 2, "000001;08:07:00;12:10:00", "000002;00:00:00")
+        Giorno(cartella, "2014-04", 7, "000001;08:00:15;12:00:55")
+        Directory.CreateDirectory(Path.Combine(cartella, "Commesse"))
+        File.WriteAllText(Path.Combine(cartella, "Commesse", "C1.csv"), "000001;01/04/2014;08:00:00;10:00:00" & vbCrLf & "000002;01/04/2014;22:00:00;23:00:00" & vbCrLf)
+        File.WriteAllText(Path.Combine(cartella, "Commesse", "C2.csv"), "000001;02/04/2014;08:07:00;12:10:00" & vbCrLf)
+        Return cartella
+    End Function
+
+    ''' <summary>
+    ''' Record criptati di Riepilogo.txt (4 caratteri, codice, giorno, mese, anno, hhmm, stato 0 entrata o
+    ''' 1 uscita): le timbrature di 000001 l'1 e il 2 aprile 2014, il turno di notte di 000002 dalle 22
+    ''' dell'1 alle 6 del 2 e una timbratura di maggio; la commessa C1.
+    ''' </summary>
+    Function CartellaCriptata() As String
+        Dim cartella As String = NuovaCartella()
+        Dim record() As String = {"0000010104201408000", "0000010104201412001", "0000010104201413000", "0000010104201417001",
+                                  "0000020104201422000", "0000020204201406001", "0000010204201408070", "0000010204201412101",
+                                  "0000010105201408000"}
+        File.WriteAllLines(Path.Combine(cartella, "Riepilogo.txt"), record.Select(Function(r) Module1.RijndaelSimple.Encrypt("TERM" & r, "PASSPHRASE_PLACEHOLDER", "SALT_PLACEHOLDER", "SHA1", 2, "IV_PLACEHOLDER16", 256)))
+        Directory.CreateDirectory(Path.Combine(cartella, "Commesse"))
+        File.WriteAllText(Path.Combine(cartella, "Commesse", "C1.csv"), "000001;01/04/2014;08:00:00;10:00:00" & vbCrLf)
         Return cartella
     End Function
 
