@@ -1,0 +1,130 @@
+''' <summary>
+''' Le altre finestre: job 13 (Form7, filtri), job 14 (Form4, liste), job 16 (Form5, timbrature) e
+''' job 17 (Form6, costi).
+''' </summary>
+Public Class FinestreTest
+    Private Shared Function Spuntati(ByVal f As Form1) As String()
+        Return f.TreeView1.Nodes.Cast(Of TreeNode).Where(Function(n) n.Checked).Select(Function(n) n.Text.Substring(0, 6)).ToArray()
+    End Function
+
+    ''' <summary>Apre i filtri con "Filtra Lista" e conferma con il filtro scelto.</summary>
+    Private Shared Sub Filtra(ByVal f As Form1, ByVal scegli As Action(Of Form7))
+        AlDialogo = Sub(dialogo As Form)
+                        Dim filtri As Form7 = CType(dialogo, Form7)
+                        scegli(filtri)
+                        filtri.Button1.PerformClick()
+                        If filtri.Visible Then filtri.Close()
+                    End Sub
+        f.Button8.PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub FiltriPerListaOpzionaleECategoria()
+        Esegui(Sub()
+                   Dim f As Form1 = Avvia(NuovaCartella())
+                   Directory.CreateDirectory(Path.Combine(App, "Liste"))
+                   File.WriteAllText(Path.Combine(App, "Liste", "Ufficio.txt"), "000002;" & vbCrLf)
+                   f.TreeView1.Nodes(0).Checked = True
+                   Filtra(f, Sub(filtri) filtri.ComboBox6.Text = "Ufficio")
+                   Assert.Equal({"000002"}, Spuntati(f))
+                   Filtra(f, Sub(filtri) filtri.ComboBox1.Text = "Turno A")
+                   Assert.Equal({"000001"}, Spuntati(f))
+                   Filtra(f, Sub(filtri) filtri.ComboBox2.Text = "Impiegati")
+                   Assert.Equal({"000002"}, Spuntati(f))
+                   Filtra(f, Sub(filtri)
+                                 Assert.Equal({"Impiegati", "Operai"}, filtri.ComboBox2.Items.Cast(Of Object).Select(Function(c) c.ToString).ToArray())
+                             End Sub)
+                   Assert.Equal({"Selezionare almeno un filtro"}, Messaggi)
+                   Assert.Empty(Spuntati(f))
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ListeNuovaSalvaECancella()
+        Esegui(Sub()
+                   Avvia(NuovaCartella())
+                   Dim filtri As Form7 = Global.RiepilogoPresenze.My.MyProject.Forms.Form7
+                   filtri.Show()
+                   filtri.Button8.PerformClick()
+                   Dim liste As Form4 = Global.RiepilogoPresenze.My.MyProject.Forms.Form4
+                   liste.TreeView1.Nodes(1).Checked = True
+                   liste.TextBox1.Text = "Ufficio"
+                   liste.Button2.PerformClick()
+                   Dim lista As String = Path.Combine(App, "Liste", "Ufficio.txt")
+                   Assert.Equal("000002;", File.ReadAllLines(lista)(0))
+                   Assert.Equal({"Ufficio"}, liste.ComboBox1.Items.Cast(Of Object).Select(Function(c) c.ToString).ToArray())
+                   Assert.False(liste.TreeView1.Nodes(1).Checked)
+                   liste.ComboBox1.SelectedIndex = 0
+                   Assert.Equal("Ufficio", liste.TextBox1.Text)
+                   Assert.True(liste.TreeView1.Nodes(1).Checked)
+                   liste.Button3.PerformClick()
+                   Assert.False(File.Exists(lista))
+                   Assert.Empty(liste.ComboBox1.Items)
+                   Assert.Equal({"Lista salvata correttamente", "Lista cancellata correttamente"}, Messaggi)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub TimbratureCaricaSalvaRifiutaEdElimina()
+        Esegui(Sub()
+                   Dim cartella As String = CartellaAprile()
+                   Dim f As Form1 = Avvia(cartella)
+                   f.Button10.PerformClick()
+                   Dim timbrature As Form5 = Global.RiepilogoPresenze.My.MyProject.Forms.Form5
+                   timbrature.ComboBox1.Text = "2014"
+                   timbrature.ComboBox2.Text = "04"
+                   timbrature.ComboBox3.Text = "1"
+                   timbrature.ComboBox4.Text = "2014"
+                   timbrature.ComboBox5.Text = "04"
+                   timbrature.ComboBox6.Text = "2"
+                   timbrature.Button1.PerformClick()
+                   Dim griglia As DataGridView = timbrature.DataGridView1
+                   Assert.Equal(4, griglia.Rows.Count)
+                   Assert.Equal("Bianchi_Luca", griglia.Rows(1).Cells(1).Value)
+                   Assert.Equal("08:00:00", griglia.Rows(1).Cells(15).Value)
+
+                   Dim giorno1 As String = Path.Combine(cartella, "2014-04", "1.csv")
+                   griglia.CurrentCell = griglia.Rows(0).Cells(0)
+                   Assert.Equal("17:00:00", timbrature.Timbr_4TextBox.Text)
+                   timbrature.Timbr_4TextBox.Text = "17:30:00"
+                   timbrature.Button3.PerformClick()
+                   Assert.Equal({"000001;08:00:00;12:00:00;13:00:00;17:30:00", "000002;22:00:00;06:00:00"}, File.ReadAllLines(giorno1))
+
+                   griglia.CurrentCell = griglia.Rows(0).Cells(0)
+                   timbrature.Timbr_2TextBox.Text = "25:99"
+                   timbrature.Button3.PerformClick()
+                   Assert.Equal("000001;08:00:00;12:00:00;13:00:00;17:30:00", File.ReadAllLines(giorno1)(0))
+
+                   griglia.CurrentCell = griglia.Rows(1).Cells(0)
+                   timbrature.Button2.PerformClick()
+                   Assert.Equal({"000001;08:00:00;12:00:00;13:00:00;17:30:00"}, File.ReadAllLines(giorno1))
+                   Assert.Equal(3, griglia.Rows.Count)
+                   Assert.Equal({"timbrature salvate correttamente", "un valore inserito non è nel formato valido",
+                                 "Confermi la cancellazione della riga?", "timbrature cancellate correttamente"}, Messaggi)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub CostiCreaSalvaAggiornaEdElimina()
+        Esegui(Sub()
+                   Dim cartella As String = NuovaCartella()
+                   Dim f As Form1 = Avvia(cartella)
+                   f.Button12.PerformClick()
+                   Dim costi As Form6 = Global.RiepilogoPresenze.My.MyProject.Forms.Form6
+                   Dim db As String = Path.Combine(cartella, "db.s3db")
+                   Assert.Equal({"Impiegati", "Operai"}, costi.CategoriaTextBox.Items.Cast(Of Object).Select(Function(c) c.ToString).ToArray())
+                   For Each costo As String In {"12", "15"}
+                       costi.CategoriaTextBox.Text = "Operai"
+                       costi.CostoTextBox.Text = costo
+                       costi.Button4.PerformClick()
+                   Next
+                   Dim righe = GestioneDB.Seleziona("SELECT Categoria, Costo FROM Costi", db, "").Tables(0).Rows
+                   Assert.Equal(1, righe.Count)
+                   Assert.Equal("15", righe(0)(1).ToString)
+                   Assert.Equal("", costi.CategoriaTextBox.Text)
+                   costi.CategoriaTextBox.Text = "Operai"
+                   costi.Button5.PerformClick()
+                   Assert.Equal(0, GestioneDB.Seleziona("SELECT * FROM Costi", db, "").Tables(0).Rows.Count)
+               End Sub)
+    End Sub
+End Class
