@@ -32,7 +32,7 @@ Public Class Form9
 
     Private Sub Form9_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         If consentito = False Then
-            End
+            Application.Exit()
         End If
     End Sub
 End Class

@@ -29,7 +29,7 @@ Public Class Registr
     ''' </summary>
     Private Sub Registr_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         If TextBox4.Text = "si" And registrato = False Then
-            End
+            Application.Exit()
         End If
     End Sub
 End Class
