@@ -695,7 +695,7 @@ Public Class Form1
             Dim giorno As Short
             Dim contatore As Integer
             ' One row per day-file line, sized for 31 days for every employee in the list.
-            Dim mat(30 * TreeView1.Nodes.Count, 2) As String
+            Dim mat(31 * TreeView1.Nodes.Count, 2) As String
             Dim app(30) As String
             contatore = 0
             For giorno = CInt(ComboBox3.Text) To CInt(ComboBox4.Text)
@@ -1071,7 +1071,7 @@ Public Class Form1
             Dim contatore As Long
             ' mat holds one row per day-file line: the day, the employee code, and the remaining
             ' "time;time;..." text. Rows are filled from 0, and the first empty row marks the end.
-            Dim mat(30 * TreeView1.Nodes.Count, 2) As String
+            Dim mat(31 * TreeView1.Nodes.Count, 2) As String
             Dim appGiorni(30) As String
             contatore = 0
             For giorno = CInt(ComboBox3.Text) To CInt(ComboBox4.Text)
@@ -1081,8 +1081,8 @@ Public Class Form1
                     Dim riga As String
                     Do
                         riga = leggi.ReadLine
-                        ' A line without ";" ends reading that file.
-                        If riga.IndexOf(";") = -1 Then
+                        ' An empty file, or a line without ";", ends reading that file.
+                        If riga Is Nothing OrElse riga.IndexOf(";") = -1 Then
                             Exit Do
                         End If
                         mat(contatore, 0) = giorno
@@ -1208,12 +1208,12 @@ Public Class Form1
                 rigaDaScrivere = ""
                 Dim passato As Short = 0
                 ' Columns 1–11 (code, name, date and eight stamp slots) are always written; after
-                ' that the row stops at the first empty cell. So with up to eight stamps, TOT
+                ' that the row stops before the first empty cell. So with up to eight stamps, TOT
                 ' lands in the twelfth column, under its header.
                 For contatore5 = 1 To 20
                     rigaDaScrivere = rigaDaScrivere & app(contatore2, contatore5) & ";"
                     passato = contatore5
-                    If app(contatore2, contatore5) = "" And passato >= 11 Then
+                    If app(contatore2, contatore5) = "" And passato >= 11 Or passato = 11 And app(contatore2, 12) = "" Then
                         Exit For
                     End If
                 Next
@@ -1322,9 +1322,9 @@ Public Class Form1
                             End If
                         End If
                     Else
-                        ' calcola returns "0" for an odd number of stamps. Rows whose stamp
-                        ' columns are mostly empty get "Riposo"; others get "0".
-                        If Not rigaDaScrivere.IndexOf(";;;;;;;;;;") = -1 Then
+                        ' calcola returns "0" for an odd number of stamps or none. Rows whose stamp
+                        ' columns are all empty get "Riposo"; others get "0".
+                        If Not rigaDaScrivere.IndexOf(";;;;;;;;;") = -1 Then
                             rigaDaScrivere = rigaDaScrivere & "Riposo"
                         Else
                             rigaDaScrivere = rigaDaScrivere & "0"
@@ -1341,7 +1341,7 @@ Public Class Form1
                 If Not indice = 0 Then
                     scriviFile.WriteLine(rigaDaScrivere)
                 Else
-                    If Not rigaDaScrivere.IndexOf("Totale mese") = 0 And Not rigaDaScrivere = ";;;;;;;;;;;0" And Not rigaDaScrivere = ";;;;;;;;;;;;Riposo" Then
+                    If Not rigaDaScrivere.IndexOf("Totale mese") = 0 And Not rigaDaScrivere = ";;;;;;;;;;;0" And Not rigaDaScrivere = ";;;;;;;;;;;Riposo" Then
                         scriviFile.WriteLine(rigaDaScrivere)
                     End If
 
@@ -1409,10 +1409,12 @@ Public Class Form1
     ''' <summary>
     ''' Adds two hh:mm:ss durations for the running weekly and monthly totals. With either rounding
     ''' option, both operands are rounded down to the fraction again at each addition. Empty
-    ''' operands are skipped. A zero sum returns "0" and a parse error returns "".
+    ''' operands are skipped, and so is a running total of "0". A zero sum returns "0" and a parse
+    ''' error returns "".
     ''' </summary>
     Function aggTotMese(ByVal val1 As String, ByVal val2 As String) As String
         Try
+            If val1 = "0" Then val1 = ""
             Dim tempocont As Short = 0
             Dim tot As Integer = 0
             If CheckBox2.Checked = True And Not ComboBox5.Text = "" Then
@@ -1525,7 +1527,7 @@ Public Class Form1
             rigaDaScrivere = temp(0) & ";" & temp(1) & ";" & temp(2)
             Dim totok As String
             'calcolo tot ore
-            totok = (calcola(temp(3), temp(4), temp(5), temp(6), temp(7), temp(8), "", ""))
+            totok = (calcola(temp(3), temp(4), temp(5), temp(6), temp(7), temp(8), temp(9), temp(10)))
             rigaDaScrivere = rigaDaScrivere & ";" & totok
             Try
                 For i = 0 To UBound(ricomposto)
@@ -1616,7 +1618,7 @@ Public Class Form1
     ''' <summary>
     ''' Worked time for up to four entry/exit pairs. Odd parameters are entries and are subtracted;
     ''' even ones are exits and are added; empty ones are skipped. Returns hh:mm:ss, "0" when the
-    ''' number of stamps is odd, or "" on any parse error.
+    ''' number of stamps is odd or zero, or "" on any parse error.
     ''' </summary>
     Function calcola(ByVal t1 As String, ByVal t2 As String, ByVal t3 As String, ByVal t4 As String, ByVal t5 As String, ByVal t6 As String, ByVal t7 As String, ByVal t8 As String) As String
         Try
@@ -1707,12 +1709,12 @@ Public Class Form1
                 tot = a * minuti * 60
             End If
             ' A negative total means the shift crossed midnight, so one day is added. In 22:00:00
-            ' and out 06:00:00 give 21600 - 79200 = -57600, plus 86400 = 28800 = 08:00:00. This
-            ' branch returns before the odd/even check.
-            If tot < 0 Then
+            ' and out 06:00:00 give 21600 - 79200 = -57600, plus 86400 = 28800 = 08:00:00. Only an
+            ' even, non-zero number of stamps gives a time.
+            If tot < 0 And OddOrEven(tempocont) = "pari" Then
                 tot = tot + (24 * 60 * 60)
                 Return ritrasforma(tot)
-            ElseIf OddOrEven(tempocont) = "pari" Then
+            ElseIf OddOrEven(tempocont) = "pari" And tempocont > 0 Then
                 Return ritrasforma(tot)
             Else
                 Return "0"
@@ -1776,10 +1778,10 @@ Public Class Form1
                 aa = Math.Floor(aa)
                 tot = aa * minuti * 60
             End If
-            If tot < 0 Then
+            If tot < 0 And OddOrEven(tempocont) = "pari" Then
                 tot = tot + (24 * 60 * 60)
                 Return ritrasforma(tot)
-            ElseIf OddOrEven(tempocont) = "pari" Then
+            ElseIf OddOrEven(tempocont) = "pari" And tempocont > 0 Then
                 Return ritrasforma(tot)
             Else
                 Return "0"
@@ -1791,8 +1793,8 @@ Public Class Form1
 
     End Function
     ''' <summary>
-    ''' Converts "hh:mm:ss" or "hh.mm.ss" to seconds, and all three fields are required. Example:
-    ''' "08:30:15" gives 28800 + 1800 + 15 = 30615.
+    ''' Converts "hh:mm:ss" or "hh.mm.ss" to seconds; without the seconds field they count as 0.
+    ''' Example: "08:30:15" gives 28800 + 1800 + 15 = 30615.
     ''' </summary>
     Function trasforma(ByVal ora As String) As Integer
         Dim situa As Integer
@@ -1804,7 +1806,7 @@ Public Class Form1
         End If
         situa = (arrayora(0) * 60 * 60)
         situa = situa + (arrayora(1) * 60)
-        situa = situa + (arrayora(2))
+        If UBound(arrayora) > 1 Then situa = situa + (arrayora(2))
         Return situa
     End Function
     ''' <summary>
@@ -1822,7 +1824,7 @@ Public Class Form1
         End If
         situa = (arrayora(0) * 60 * 60)
         situa = situa + (arrayora(1) * 60)
-        situa = situa + (arrayora(2))
+        If UBound(arrayora) > 1 Then situa = situa + (arrayora(2))
         If eccesso = True Then
             situa = situa / (minuti * 60)
             situa = Math.Ceiling(situa)
@@ -1991,7 +1993,7 @@ Public Class Form1
             Else
                 ttt = rigaLetta.Split(";")
             End If
-            If ttt(2) = "" Then
+            If ttt(2) = "" And Not ttt(1) = "Totale mese" Then
             Else
                 If Not lav = ttt(1) Then
                     If ttt(1) = "Totale mese" Then

@@ -110,6 +110,7 @@ Public Class Form3
             Next
             ' Data rows start at sheet row 2, one row per matched line.
             For k As Int16 = 0 To UBound(daCercare)
+                If daCercare(k) = Nothing Then Exit For
                 Dim prova As String = daCercare(k)
                 Dim provata() As String = prova.Split(";")
                 For m As Int16 = 0 To UBound(provata)

@@ -117,6 +117,8 @@ Public Class Form4
             pos = riga.IndexOf(nomeAChar(0) & ";")
             If pos <> -1 Then
                 TreeView1.Nodes(i).Checked = True
+            Else
+                TreeView1.Nodes(i).Checked = False
             End If
 
         Next

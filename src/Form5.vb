@@ -99,7 +99,7 @@ Public Class Form5
                         End If
                         ' The first Elenco line with the same code supplies the name.
                         For chiContare = 0 To UBound(ricercaElenco)
-                            Dim ricerca() As String = ricercaElenco(chiContare).Split(New Char() {";"})
+                            Dim ricerca() As String = Split(ricercaElenco(chiContare), ";")
                             If ricerca(0) = nominativi(0) Then
                                 giorno = ricerca(1)
                                 Exit For
@@ -147,10 +147,9 @@ Public Class Form5
                     reader.Close()
                 End If
                 giornoC = giornoC + 1
-                ' The end test compares text, so ComboBox4 and ComboBox5 must hold the same form
-                ' as annoC and meseC (two-digit month). Otherwise this branch is never taken. The
-                ' end day itself is included because the test runs after the increment.
-                If annoC = ComboBox4.Text And meseC = ComboBox5.Text Then
+                ' The end test compares numbers, and also ends a start month later than the end
+                ' month. The end day itself is included because the test runs after the increment.
+                If CInt(annoC) * 12 + CInt(meseC) >= CInt(ComboBox4.Text) * 12 + CInt(ComboBox5.Text) Then
                     If giornoC > CInt(ComboBox6.Text) Then
                         cambioPeriodo = True
                     End If
@@ -242,8 +241,9 @@ Public Class Form5
                     Dim linea As String
                     Do
                         linea = filetto.ReadLine
-                        ' Reading a day file stops at the first line without ";".
-                        If linea.IndexOf(";") = -1 Then
+                        ' Reading a day file stops at the first line without ";", or at once on an
+                        ' empty file.
+                        If linea Is Nothing OrElse linea.IndexOf(";") = -1 Then
                             Exit Do
                         End If
                         ' Date key in the form year-month-day with the day not padded, for example
@@ -257,7 +257,7 @@ Public Class Form5
                 End If
                 giornoC = giornoC + 1
 
-                If annoC = ComboBox4.Text And meseC = ComboBox5.Text Then
+                If CInt(annoC) * 12 + CInt(meseC) >= CInt(ComboBox4.Text) * 12 + CInt(ComboBox5.Text) Then
                     If giornoC > CInt(ComboBox6.Text) Then
                         flagTerminatoMese = True
                     End If
@@ -276,18 +276,19 @@ Public Class Form5
                     End If
                 End If
             Loop Until flagTerminatoMese
-            ' Trims the array to the entries read plus one empty row.
-            ReDim Preserve elencoMesi(chiavep, 2)
+            ' The entries read end at index letti, which stays empty.
+            Dim letti As Int32 = chiavep
             Dim riga(10000, 16) As String
             Dim partegiorno As Int16 = 2
             Dim nominativo(2) As String
             Dim sbloccaSostituzione As Boolean = True
             Dim sostituisci As Boolean = False
             Dim dataCancella As String = ""
-            For chiavep = 0 To UBound(elencoMesi)
-                If CInt(elencoMesi(chiave, 0)) = chiCont And elencoMesi(chiave, 1) = nominativo(0) Then
-                    If chiCont = CInt(elencoMesi(chiave, 0)) Then
-                        Dim timbrature() As String = elencoMesi(chiave, 2).Split(";")
+            For chiavep = 0 To letti
+                ' The day is the last part of the date key, as in 2014-03-5.
+                If elencoMesi(chiavep, 0) Like "*-" & chiCont And elencoMesi(chiavep, 1) = nominativo(0) Then
+                    If elencoMesi(chiavep, 0) Like "*-" & chiCont Then
+                        Dim timbrature() As String = elencoMesi(chiavep, 2).Split(";")
                         For j As Int16 = 0 To UBound(timbrature)
 
                             If sostituisci Then
@@ -310,7 +311,7 @@ Public Class Form5
                         partegiorno = partegiorno + 1
                     End If
                 End If
-                If elencoMesi(chiave, 0) = "" Then
+                If elencoMesi(chiavep, 0) = "" Then
                     GoTo uscita
                 End If
             Next
@@ -513,8 +514,8 @@ arrTot:
     End Function
 
     ''' <summary>
-    ''' Accepts "." or ":" as separator and needs hours, minutes and seconds. Example: "08:30:15" =
-    ''' 8*3600 + 30*60 + 15 = 30615. A value with only two fields throws.
+    ''' Accepts "." or ":" as separator; without the seconds field they count as 0. Example:
+    ''' "08:30:15" = 8*3600 + 30*60 + 15 = 30615.
     ''' </summary>
     Public Function trasforma(ByVal ora As String) As Int32
         Dim differenza As String()
@@ -526,13 +527,13 @@ arrTot:
         Dim totale As Int32
         totale = differenza(0) * 60 * 60
         totale = totale + (differenza(1) * 60)
-        totale = totale + differenza(2)
+        If UBound(differenza) > 1 Then totale = totale + differenza(2)
         Return totale
     End Function
     ''' <summary>
     ''' Rounds a time to a step of minuti minutes: up (Ceiling) for entries, down (Floor) for exits.
     ''' Example with 15: 08:07:00 = 29220, and 29220 / 900 = 32.47, so ceiling gives 33 * 900 =
-    ''' 08:15:00 and floor gives 08:00:00. The input needs three fields, like trasforma.
+    ''' 08:15:00 and floor gives 08:00:00. The seconds may be missing, as in trasforma.
     ''' </summary>
     Public Function trasforma2(ByVal ora As String, ByVal eccesso As Boolean, ByVal minuti As Int16) As Int32
         Dim differenza As String()
@@ -544,7 +545,7 @@ arrTot:
         Dim totale As Double
         totale = differenza(0) * 60 * 60
         totale = totale + (differenza(1) * 60)
-        totale = totale + differenza(2)
+        If UBound(differenza) > 1 Then totale = totale + differenza(2)
         If eccesso Then
             totale = totale / (minuti * 60)
             totale = Math.Ceiling(totale)
@@ -813,15 +814,15 @@ arrTot:
             riscrittura = ""
             Do
                 linea = reader.ReadLine
-                ' Reading stops at the first line of one character or less. Lines after it are not
-                ' in riscrittura, so the rewrite below leaves them out.
-                If linea.Length <= 1 Then
+                ' Reading stops at the first line of one character or less, or at once on an empty
+                ' file. Lines after it are not in riscrittura, so the rewrite below leaves them out.
+                If Len(linea) <= 1 Then
                     Exit Do
                 End If
                 riscrittura = riscrittura & linea & vbCrLf
             Loop Until reader.EndOfStream
             reader.Close()
-            Dim tempo() As String = riscrittura.Split(vbCrLf)
+            Dim tempo() As String = riscrittura.Split(New String() {vbCrLf}, StringSplitOptions.None)
             codGiornoEsiste = False
 
             ' The text ends with a line break, so the last piece of the split holds no line.
@@ -835,9 +836,9 @@ arrTot:
                 End If
                 If tempo(direzione).IndexOf(";") <> -1 Then
                     codGiornoTimbr = tempo(direzione).Substring(0, tempo(direzione).IndexOf(";"))
-                    ' The first line whose code field contains Codice is the one taken. Exit For
+                    ' The first line whose code field is Codice is the one taken. Exit For
                     ' leaves direzione and modificato on it.
-                    If codGiornoTimbr.Contains(Codice) Then
+                    If codGiornoTimbr = Codice Then
                         codGiornoEsiste = True
                         Exit For
                     End If
@@ -867,9 +868,9 @@ arrTot:
                     riga = direzione
                 End If
             Else
-                ' If the existing file text holds no ";" at all, the method returns without
-                ' writing and without a message.
-                If riscrittura.IndexOf(";") = -1 Then
+                ' If the existing file text is not empty but holds no ";" at all, the method
+                ' returns without writing and without a message.
+                If riscrittura <> "" And riscrittura.IndexOf(";") = -1 Then
                     Exit Sub
                 End If
                 Dim writer2 As New System.IO.StreamWriter(cartellaPresenzeMeseAttuale)

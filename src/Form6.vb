@@ -14,7 +14,12 @@ Public Class Form6
         Else
             Dim stringa As String
             stringa = "CREATE TABLE [Costi] ([Categoria] vARCHAR(20) NOT NULL , [Costo] numeric NOT NULL);"
-            GestioneDB.Aggiorna(stringa, destinazione & "\db.s3db", "")
+            Try
+                GestioneDB.Aggiorna(stringa, destinazione & "\db.s3db", "")
+            Catch ex As Exception
+                Form2.Show()
+                Form2.TextBox1.Text = "Errore :" & ex.ToString
+            End Try
             aggiorna()
         End If
     End Sub
@@ -68,15 +73,20 @@ Public Class Form6
             Next
         Catch ex As Exception
         End Try
-        If trovato = True Then
-            GestioneDB.Aggiorna(stringaUpdate, destinazione & "\db.s3db", "")
-            MsgBox("Dati aggiornati correttamente")
-            aggiorna()
-        Else
-            GestioneDB.Aggiorna(stringaInsert, destinazione & "\db.s3db", "")
-            MsgBox("Dati aggiornati correttamente")
-            aggiorna()
-        End If
+        Try
+            If trovato = True Then
+                GestioneDB.Aggiorna(stringaUpdate, destinazione & "\db.s3db", "")
+                MsgBox("Dati aggiornati correttamente")
+                aggiorna()
+            Else
+                GestioneDB.Aggiorna(stringaInsert, destinazione & "\db.s3db", "")
+                MsgBox("Dati aggiornati correttamente")
+                aggiorna()
+            End If
+        Catch ex As Exception
+            Form2.Show()
+            Form2.TextBox1.Text = "Errore :" & ex.ToString
+        End Try
         nuovo()
     End Sub
 

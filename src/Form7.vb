@@ -64,6 +64,10 @@ Public Class Form7
     Private Sub Button1_Click(sender As System.Object, e As System.EventArgs) Handles Button1.Click
         ' Only one filter is applied, in this order: list file, then Opzionale, then Categoria.
         If ComboBox6.Text <> "" Then
+            If Not File.Exists(Application.StartupPath & "\Liste\" & ComboBox6.Text & ".txt") Then
+                MsgBox("Lista non trovata")
+                Exit Sub
+            End If
             ' Only the list filter unticks everything first; the database filters add ticks to
             ' those already set.
             Dim i As Integer

@@ -143,11 +143,13 @@ Module GestioneDB
 			Dim righeInteressate As Integer = sqlcmd0.ExecuteNonQuery
 			connessione.Close()
 		Catch ex As Exception
+			Throw
 		End Try
 	End Sub
 	Public Sub Aggiorna2(ByVal querystring As String, ByVal database As String, ByVal file As String)
 		Dim conta As Int16 = 0
-		'Ciclo che ritenta l'aggiornamento fino a 4 volte, attendendo tra un tentativo e l'altro
+		'Ciclo che ritenta l'aggiornamento fino a 4 volte, attendendo tra un tentativo e l'altro;
+		'se anche l'ultimo fallisce l'errore passa al chiamante
 		Do
 			Try
 				' Dichiaro le variabili
@@ -161,6 +163,7 @@ Module GestioneDB
 				connessione.Close()
 				Exit Do
 			Catch ex As Exception
+				If conta = 3 Then Throw
 				Threading.Thread.Sleep(357)
 			End Try
 			conta += 1

@@ -50,6 +50,8 @@ Friend Module Aiuto
                                    End Try
                                End Sub)
         filo.SetApartmentState(ApartmentState.STA)
+        ' Un test che non termina non deve trattenere il processo dei test.
+        filo.IsBackground = True
         filo.Start()
         If Not filo.Join(60000) Then Throw New TimeoutException("il test non è terminato")
         If errore IsNot Nothing Then Throw New Exception(errore.Message, errore)

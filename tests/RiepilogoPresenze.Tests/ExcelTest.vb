@@ -60,6 +60,15 @@ Public Class ExcelTest
                    Assert.Equal({Riga("CODICE", "Nominativo", "DATA", "ENTRATA1", "USCITA1", "ENTRATA2", "USCITA2", "ENTRATA3", "USCITA3", "TOT"),
                                  Riga("000001", "Rossi_Mario", "01/04/2014", "08:00:00", "10:00:00", "", "", "", "", Formula)}, Report("CommessaC1.xls"))
                    Assert.Null(Errore())
+                   ' Una commessa senza righe dei lavoratori spuntati dà il foglio vuoto.
+                   For Each nodo As TreeNode In commesse.TreeView1.Nodes
+                       nodo.Checked = nodo.Text = "C2.csv"
+                   Next
+                   commesse.TreeView2.Nodes(0).Checked = False
+                   commesse.TreeView2.Nodes(1).Checked = True
+                   commesse.Button1.PerformClick()
+                   Assert.Equal(1, Report("CommessaC2.xls").Length)
+                   Assert.Null(Errore())
                End Sub)
     End Sub
 End Class
