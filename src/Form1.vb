@@ -54,7 +54,7 @@ Public Class Form1
         Dim i As Int16
         ds = GestioneDB.Seleziona("Select Categoria from ELENCO WHERE Categoria <> '' order by Categoria", TextBox1.Text & "\db.s3db", "")
         Try
-            For i = 0 To ds.Tables(0).Rows.Count
+            For i = 0 To ds.Tables(0).Rows.Count - 1
                 If Not cat = ds.Tables(0).Rows(i).Item(0).ToString Then
                     cat = ds.Tables(0).Rows(i).Item(0).ToString
                     ComboBox7.Items.Add(cat)
@@ -224,6 +224,7 @@ Public Class Form1
                     TreeView1.Nodes.Add(riga.Replace(";", " - "))
                 End If
             Loop While Not leggielenco.EndOfStream
+            leggielenco.Close()
             TreeView1.EndUpdate()
         Else
             MsgBox("Non è presente il file 'Elenco.csv' nella cartella 'GiorniPresenze' selezionata")
@@ -1498,6 +1499,7 @@ Public Class Form1
                     ReDim Preserve ricomposto(contresto)
                     Dim mstrind As Integer
                     mstring = leggi.ReadLine
+                    If mstring Is Nothing Then Exit Do
                     mstrind = mstring.IndexOf(ComboBox2.Text & "/" & ComboBox1.Text)
                     If Not mstrind = -1 Then
                         ricomposto(contresto) = nomefile & ";" & mstring

@@ -54,7 +54,7 @@ Public Class Form3
                     nomeLavoratore(0) = TreeView2.Nodes(u).Text.Substring(0, 6)
                     nomeLavoratore(2) = TreeView2.Nodes(u).Text.Substring(9)
                     For riga As Int16 = 0 To UBound(lavoratore)
-                        If lavoratore(riga).IndexOf(nomeLavoratore(0) + ";") <> -1 Then
+                        If lavoratore(riga) IsNot Nothing AndAlso lavoratore(riga).IndexOf(nomeLavoratore(0) + ";") <> -1 Then
                             ReDim Preserve daCercare(count)
                             ' Puts the worker name after the code, e.g. "000123;..." becomes
                             ' "000123;Name;...", so every later field moves one column right.

@@ -59,6 +59,7 @@ Public Class Form4
                     TreeView1.Nodes.Add(riga.Replace(";", " - "))
                 End If
             Loop Until strmLettore.EndOfStream = True
+            strmLettore.Close()
         Else
             MsgBox("Non è presente il file 'Elenco.csv' nella cartella 'GiorniPresenze' selezionata")
         End If
@@ -131,6 +132,10 @@ Public Class Form4
         Dim i As Short
         Dim riga As String
 
+        If TextBox1.Text = "" Then
+            MsgBox("inserire il nome della lista")
+            Exit Sub
+        End If
         ' An existing list with the same name is overwritten.
         strmScrittore = New System.IO.StreamWriter(Application.StartupPath & "\Liste\" & TextBox1.Text & ".txt")
 

@@ -49,6 +49,7 @@ Public Class Form5
                     End If
                     chiCont += 1
                 Loop Until filetto.EndOfStream
+                filetto.Close()
             Else
                 MsgBox("Non è presente il file 'Elenco.csv' nella cartella 'GiorniPresenze' selezionata")
                 Exit Sub
@@ -97,7 +98,9 @@ Public Class Form5
                         If ((nominativi.Length = 1) AndAlso nominativi(0).IndexOf(";") = -1) Then
                             Exit Do
                         End If
-                        ' The first Elenco line with the same code supplies the name.
+                        ' The first Elenco line with the same code supplies the name; with none it
+                        ' stays empty.
+                        giorno = ""
                         For chiContare = 0 To UBound(ricercaElenco)
                             Dim ricerca() As String = Split(ricercaElenco(chiContare), ";")
                             If ricerca(0) = nominativi(0) Then
@@ -176,7 +179,7 @@ Public Class Form5
             DataGridView1.AutoResizeColumns()
             ' ultimariga is set by Button3_Click before it calls back here, so the cursor returns
             ' to the row just saved.
-            DataGridView1.CurrentCell = DataGridView1.Rows(ultimariga).Cells(0)
+            If ultimariga < DataGridView1.Rows.Count Then DataGridView1.CurrentCell = DataGridView1.Rows(ultimariga).Cells(0)
         Catch ex As Exception
             MsgBox(ex.ToString)
         End Try
@@ -221,6 +224,7 @@ Public Class Form5
                     End If
                     chiCont += 1
                 Loop Until filetto1.EndOfStream
+                filetto1.Close()
             Else
                 MsgBox("Non è presente il file 'Elenco.csv' nella cartella 'GiorniPresenze' selezionata")
                 Exit Sub
@@ -852,9 +856,9 @@ arrTot:
                     MsgBox("2 timbrature stessa persona in 1 min.")
                 Else
                     Dim timbr2 As String = Codice & ";" & a
-                    ' Replace swaps every occurrence of the old line's text in the file, not just
-                    ' the line found above.
-                    riscrittura = riscrittura.Replace(modificato, timbr2)
+                    ' Only the line found above is replaced.
+                    tempo(direzione) = timbr2
+                    riscrittura = String.Join(vbCrLf, tempo)
                     If riscrittura.IndexOf(";") = -1 Then
                         Exit Sub
                     End If

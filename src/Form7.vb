@@ -16,7 +16,7 @@ Public Class Form7
         Dim controllo As String = ""
         ds = GestioneDB.Seleziona("Select Categoria from ELENCO WHERE Categoria <> '' order by Categoria", Form1.TextBox1.Text & "\db.s3db", "")
         Try
-            For i = 0 To ds.Tables(0).Rows.Count
+            For i = 0 To ds.Tables(0).Rows.Count - 1
                 ' Values arrive sorted by the query, so equal values are adjacent and comparing
                 ' with the previous one is enough to add each distinct value once.
                 If controllo <> ds.Tables(0).Rows(i).Item(0).ToString Then
@@ -31,7 +31,7 @@ Public Class Form7
         ds = New DataSet
         ds = GestioneDB.Seleziona("Select Opzionale from ELENCO WHERE Opzionale <> '' order by Opzionale", Form1.TextBox1.Text & "\db.s3db", "")
         Try
-            For i = 0 To ds.Tables(0).Rows.Count
+            For i = 0 To ds.Tables(0).Rows.Count - 1
                 If controllo <> ds.Tables(0).Rows(i).Item(0).ToString Then
                     controllo = ds.Tables(0).Rows(i).Item(0).ToString
                     ComboBox1.Items.Add(controllo)
@@ -79,6 +79,7 @@ Public Class Form7
             Dim myfile As StreamReader = New StreamReader(Application.StartupPath & "\Liste\" & ComboBox6.Text & ".txt")
             Dim txt As String = myfile.ReadLine()
             myfile.Close()
+            If txt Is Nothing Then txt = ""
             Dim arr As String() = txt.Split(New [Char]() {";"c})
             For j = 0 To Form1.TreeView1.Nodes.Count - 1
                 Dim compare As String()
