@@ -1,5 +1,5 @@
 ''' <summary>
-''' Job 1: l'avvio, con il controllo della prova, la cartella salvata, l'elenco, le categorie e
+''' L'avvio, con il controllo della prova, la cartella salvata, l'elenco, le categorie e
 ''' Ordini.txt.
 ''' </summary>
 Public Class AvvioTest

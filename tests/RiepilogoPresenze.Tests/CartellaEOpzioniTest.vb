@@ -1,6 +1,6 @@
 ''' <summary>
-''' Job 2 (cartella salvata), job 3 (seleziona/deseleziona tutti), job 4 (ultimo giorno del mese) e
-''' job 9 (opzioni che si escludono).
+''' La cartella salvata, seleziona/deseleziona tutti, l'ultimo giorno del mese e le opzioni che si
+''' escludono.
 ''' </summary>
 Public Class CartellaEOpzioniTest
     <Fact>

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Job 6, "Crea Report in Excel" (Button4), e job 15, "Gestione Commesse" (Form3), sullo stand-in di
+''' "Crea Report in Excel" (Button4) e "Gestione Commesse" (Form3), sullo stand-in di
 ''' Excel, che salva il foglio come righe separate da tabulazioni.
 ''' </summary>
 Public Class ExcelTest

@@ -1,6 +1,5 @@
 ''' <summary>
-''' Le altre finestre: job 13 (Form7, filtri), job 14 (Form4, liste), job 16 (Form5, timbrature) e
-''' job 17 (Form6, costi).
+''' Le altre finestre: Form7 (filtri), Form4 (liste), Form5 (timbrature) e Form6 (costi).
 ''' </summary>
 Public Class FinestreTest
     Private Shared Function Spuntati(ByVal f As Form1) As String()

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Job 10, la registrazione (Registr), e job 11, la password d'avvio (Form8 e Form9).
+''' La registrazione (Registr) e la password d'avvio (Form8 e Form9).
 ''' </summary>
 Public Class LicenzaTest
     <Fact>

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Job 5, "Crea Report in CSV" (creaCsv, la Sub dietro Button5), e job 12, l'errore in Form2.
+''' "Crea Report in CSV" (creaCsv, la Sub dietro Button5) e l'errore in Form2.
 ''' </summary>
 Public Class ReportCsvTest
     <Fact>

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Job 7, "Crea Totali giornalieri ... commesse" (Button7), e job 8, "Aggrega totali giornalieri in
+''' "Crea Totali giornalieri ... commesse" (Button7) e "Aggrega totali giornalieri in
 ''' stile foglio presenze" (Button9).
 ''' </summary>
 Public Class TotaliTest
