@@ -255,7 +255,7 @@ Public Class Form1
         ' causPrec carries the state of the previously replayed record, so it is cleared before a
         ' new replay. Records are handled in file order.
         causPrec = ""
-        Dim cBadge As String
+        Dim giorno As String
         Dim ArrayRighe() As String
         Dim contatore As Short
         ' On first use, the chosen folder's Elenco.csv and Riepilogo.txt are copied into a
@@ -271,7 +271,7 @@ Public Class Form1
         ' all work there. imposta restores the saved folder afterwards.
         TextBox1.Text = Application.StartupPath & "\GiorniPresenze"
         Dim file2 As String = TextBox1.Text & Path.DirectorySeparatorChar & "Riepilogo.txt"
-        Dim secondo_anno As String
+        Dim mese As String
         Dim anno As String
 
         If File.Exists(file2) Then
@@ -299,14 +299,14 @@ Public Class Form1
                     ' decryption it must be at least 23 characters long, because the substrings
                     ' below read up to index 22.
                     riga = Module1.RijndaelSimple.Decrypt(cript, "PASSPHRASE_PLACEHOLDER", "SALT_PLACEHOLDER", "SHA1", 2, "IV_PLACEHOLDER16", 256)
-                    secondo_anno = riga.Substring(12, 2)
-                    cBadge = riga.Substring(10, 2)
+                    mese = riga.Substring(12, 2)
+                    giorno = riga.Substring(10, 2)
                     anno = (riga.Substring(14, 4))
 
                     ' Rebuilds the record so positions 10–17 hold year, month and day in that
                     ' order. The time follows at 18–21 and the state at 22. The month filter below
                     ' and esegui both read this rebuilt layout.
-                    Dim riga2 As String = riga.Substring(0, 10) & anno & secondo_anno & cBadge & riga.Substring(18, 5)
+                    Dim riga2 As String = riga.Substring(0, 10) & anno & mese & giorno & riga.Substring(18, 5)
                     ReDim Preserve ArrayRighe(contatore)
                     ArrayRighe(contatore) = riga2
                     contatore = contatore + 1
@@ -393,16 +393,15 @@ Public Class Form1
     End Function
     ''' <summary>
     ''' Replays one rebuilt stamp record into the plain day files, folder\yyyy-MM\d.csv, with one
-    ''' line per employee in the form "code;time;time;...". cBadge receives the year, cAnno the hhmm
-    ''' time and cStato the state character.
+    ''' line per employee in the form "code;time;time;...".
     ''' </summary>
     Sub esegui(ByVal rigaBadge As String)
 
         Dim ccod As String
-        Dim cBadge As String
+        Dim cAnno As String
         Dim cGiorno As String
         Dim cMese As String
-        Dim cAnno As String
+        Dim cOra As String
         Dim cStato As String
         Dim cartella As String = TextBox1.Text
         Dim file2, file3 As String
@@ -413,22 +412,22 @@ Public Class Form1
         Try
 
             ccod = rigaBadge.Substring(4, 6)
-            cBadge = rigaBadge.Substring(10, 4)
+            cAnno = rigaBadge.Substring(10, 4)
             cMese = rigaBadge.Substring(14, 2)
             cGiorno = rigaBadge.Substring(16, 2)
-            cAnno = rigaBadge.Substring(18, 4)
+            cOra = rigaBadge.Substring(18, 4)
             cStato = rigaBadge.Substring(22, 1)
             ' The time is written with the installed UI culture's time separator, so "0730"
             ' becomes "07:30:00" or "07.30.00". Ore2Double2, trasforma and trasforma2 accept
             ' either separator.
             If System.Globalization.CultureInfo.InstalledUICulture.DateTimeFormat.TimeSeparator.ToString = "." Then
-                cAnno = cAnno.Substring(0, 2) & "." & cAnno.Substring(2, 2) & ".00"
+                cOra = cOra.Substring(0, 2) & "." & cOra.Substring(2, 2) & ".00"
             Else
-                cAnno = cAnno.Substring(0, 2) & ":" & cAnno.Substring(2, 2) & ":00"
+                cOra = cOra.Substring(0, 2) & ":" & cOra.Substring(2, 2) & ":00"
             End If
             ' The string is built as day/month/year and parsed by CDate with the current culture's
             ' date order.
-            data = CDate(cGiorno & "/" & cMese & "/" & cBadge)
+            data = CDate(cGiorno & "/" & cMese & "/" & cAnno)
             ' Day file names are not zero-padded ("5.csv"), while the month folder uses the
             ' two-digit month. The report readers build the same names.
             file2 = cartella & Path.DirectorySeparatorChar & data.Year & "-" & cMese & Path.DirectorySeparatorChar & data.Day & ".csv"
@@ -494,13 +493,13 @@ Public Class Form1
                         For i = 1 To temp.Length - 1
 
                             Dim diff As Double
-                            Dim pipp As Double
-                            ' diff is in seconds and pipp converts it to minutes. A stamp within
+                            Dim minuti As Double
+                            ' diff is in seconds and minuti converts it to minutes. A stamp within
                             ' one minute either side of any stamp already recorded yesterday is
                             ' treated as a duplicate and discarded.
-                            diff = Ore2Double2(cAnno) - Ore2Double2(temp(i))
-                            pipp = diff / 60
-                            If pipp <= 1 And pipp >= -1 Then 'vecchia versione =<<
+                            diff = Ore2Double2(cOra) - Ore2Double2(temp(i))
+                            minuti = diff / 60
+                            If minuti <= 1 And minuti >= -1 Then 'vecchia versione =<<
                                 ok = True
                                 Exit For
                             End If
@@ -510,27 +509,27 @@ Public Class Form1
                         Else
                             'existe come uscita
                             rigapass = i
-                            Dim entratal As Double
+                            Dim secondi As Double
 
                             ' After the For runs out, i equals temp.Length. So temp(i - 1) is
                             ' yesterday's last stamp, and rigapass is one more than yesterday's
                             ' stamp count.
-                            entratal = Ore2Double2(cAnno) - Ore2Double2(temp(i - 1))
+                            secondi = Ore2Double2(cOra) - Ore2Double2(temp(i - 1))
                             ' Hours between yesterday's last stamp and this one, carried across
                             ' midnight by the + 24. Example: last stamp 22:00:00, this one
                             ' 06:00:00 gives (21600 - 79200) / 3600 = -16, plus 24 = 8. The
                             ' conversion to Short rounds to the nearest hour.
-                            Dim entrata1 As Short = (entratal / 3600)
-                            entrata1 = entrata1 + 24
+                            Dim ore As Short = (secondi / 3600)
+                            ore = ore + 24
 
                             ' rigapass 2, 4 or 6 means yesterday holds an odd number of stamps,
                             ' i.e. an open entry. The stamp closes yesterday's line instead of
                             ' opening a new day only when all of these hold: this record has state
                             ' "1", the previous record had state "0", and fewer than 20 hours have
                             ' passed.
-                            If (rigapass = 2 Or rigapass = 4 Or rigapass = 6) And cStato = "1" And causPrec = "0" And entrata1 < 20 Then
+                            If (rigapass = 2 Or rigapass = 4 Or rigapass = 6) And cStato = "1" And causPrec = "0" And ore < 20 Then
                                 'entrata 1 sta mettendo data dopo
-                                contenuto = contenuto.Replace(rigaPrecedentelocale, rigaPrecedentelocale & ";" & cAnno)
+                                contenuto = contenuto.Replace(rigaPrecedentelocale, rigaPrecedentelocale & ";" & cOra)
                                 ' Yesterday's whole file is rewritten with the extended line.
                                 ' giaessente then stops the stamp from also being written to
                                 ' today's file.
@@ -553,7 +552,7 @@ Public Class Form1
                 ' line.
                 If Not File.Exists(file2) And giaessente = False Then
                     Dim scrive As New StreamWriter(file2)
-                    scrive.Write(ccod & ";" & cAnno & vbCrLf)
+                    scrive.Write(ccod & ";" & cOra & vbCrLf)
                     scrive.Close()
                     rigapass = 1
                 ElseIf giaessente = False Then
@@ -581,28 +580,28 @@ Public Class Form1
 
                     If trovato2 = True Then
                         Dim diff As Double
-                        Dim pipp As Double
-                        Dim trovatippp As Boolean = False
+                        Dim minuti As Double
+                        Dim duplicata As Boolean = False
                         Dim temp() As String = rigaDaControllare.Split(";")
                         For i = 1 To temp.Length - 1
-                            diff = Ore2Double2(cAnno) - Ore2Double2(temp(i))
-                            pipp = diff / 60
+                            diff = Ore2Double2(cOra) - Ore2Double2(temp(i))
+                            minuti = diff / 60
                             ' There is no lower bound here. The stamp is appended only when it is
                             ' more than one minute later than every stamp already on the line; an
                             ' earlier one, or one within a minute, is dropped.
-                            If pipp <= 1 Then
-                                trovatippp = True
+                            If minuti <= 1 Then
+                                duplicata = True
                                 Exit For
                             End If
                         Next
-                        If trovatippp = True Then
+                        If duplicata = True Then
 
                             rigapass = 0
                         Else
-                            contenuto = contenuto.Replace(rigaDaControllare, rigaDaControllare & ";" & cAnno)
-                            Dim scriviiii As New StreamWriter(file2)
-                            scriviiii.Write(contenuto)
-                            scriviiii.Close()
+                            contenuto = contenuto.Replace(rigaDaControllare, rigaDaControllare & ";" & cOra)
+                            Dim riscrive As New StreamWriter(file2)
+                            riscrive.Write(contenuto)
+                            riscrive.Close()
                             rigapass = i
                         End If
 
@@ -610,7 +609,7 @@ Public Class Form1
                         ' The employee is not yet in today's file, so a new line is appended after
                         ' the existing content, which already ends with a line break.
                         Dim scrive2 As New StreamWriter(file2)
-                        scrive2.Write(contenuto & ccod & ";" & cAnno & vbCrLf)
+                        scrive2.Write(contenuto & ccod & ";" & cOra & vbCrLf)
                         scrive2.Close()
                         rigapass = 1
                     End If
