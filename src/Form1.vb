@@ -793,12 +793,12 @@ Public Class Form1
                         ' therefore be exactly six characters, since the name starts at index 9.
                         codiceEditta(0) = TreeView1.Nodes(i).Text.Substring(0, 6)
                         codiceEditta(2) = TreeView1.Nodes(i).Text.Substring(9)
-                        Dim qsqll As String = "SELECT * FROM Elenco WHERE Codice = '" & Replace(codiceEditta(0), "'", "''") & "'"
+                        Dim query As String = "SELECT * FROM Elenco WHERE Codice = '" & Replace(codiceEditta(0), "'", "''") & "'"
                         Dim ds As New DataSet
 
-                        ds = GestioneDB.Seleziona(qsqll, TextBox1.Text & "\db.s3db", "")
-                        Dim codEditta As String
-                        codEditta = ds.Tables(0).Rows(0).Item(3).ToString
+                        ds = GestioneDB.Seleziona(query, TextBox1.Text & "\db.s3db", "")
+                        Dim codDitta As String
+                        codDitta = ds.Tables(0).Rows(0).Item(3).ToString
                         ' Elenco's second column must contain "_" to supply both parts written to
                         ' columns 4 and 5.
                         nominativo = ds.Tables(0).Rows(0).Item(1).ToString.Split("_")
@@ -813,7 +813,7 @@ Public Class Form1
                             ' Without CheckBox1, every day of the period gets a row, stamped or
                             ' not. With it, rows are written only for days that have stamps.
                             If Not quantiCi = True Then
-                                objSheet.Cells(contatore3, 3).value = codEditta
+                                objSheet.Cells(contatore3, 3).value = codDitta
                                 objSheet.Cells(contatore3, 4).value = nominativo(0)
                                 objSheet.Cells(contatore3, 5).value = nominativo(1)
                                 objSheet.Cells(contatore3, 6).value = maturazione
@@ -843,7 +843,7 @@ Public Class Form1
                                         End If
                                     End If
                                     If quantiCi = True Then
-                                        objSheet.Cells(contatore3, 3).value = codEditta
+                                        objSheet.Cells(contatore3, 3).value = codDitta
                                         objSheet.Cells(contatore3, 4).value = nominativo(0)
                                         objSheet.Cells(contatore3, 5).value = nominativo(1)
                                         objSheet.Cells(contatore3, 6).value = maturazione
@@ -1101,13 +1101,13 @@ Public Class Form1
             Dim sommaAddenda As String
             Dim contatore3 As Int16
             ' app is indexed like the output: column 1 is the code, 2 the name, 3 the date, and 4
-            ' onward the stamps. Rows start at 2. appCodice holds the Opzionale value for the same
+            ' onward the stamps. Rows start at 2. appOpzionale holds the Opzionale value for the same
             ' row.
             Dim app(10000, 20) As String
-            Dim appCodice(10000) As String
+            Dim appOpzionale(10000) As String
             Dim contatore5 As Short = 2
             Dim quantiCi As Boolean = CheckBox1.Checked
-            Dim emiss As String = ""
+            Dim ultimoCodice As String = ""
             For a = 0 To TreeView1.Nodes.Count - 1
                 If TreeView1.Nodes(a).Checked = True Then
                     Dim codiceEditta(2) As String
@@ -1126,15 +1126,15 @@ Public Class Form1
                         If quantiCi = False Then
 
                             If Not codiceEditta(0) = "" Then
-                                ' emiss ends up holding the code of the last selected employee,
+                                ' ultimoCodice ends up holding the code of the last selected employee,
                                 ' which the write loop uses to detect the end.
-                                emiss = codiceEditta(0)
+                                ultimoCodice = codiceEditta(0)
                             End If
                             app(contatore5, 1) = codiceEditta(0)
                             app(contatore5, 2) = codiceEditta(2)
                             app(contatore5, 3) = giorno & "/" & ComboBox2.Text & "/" & ComboBox1.Text
                             If Not motivoAdditionale = "" Then
-                                appCodice(contatore5) = motivoAdditionale
+                                appOpzionale(contatore5) = motivoAdditionale
                             End If
                         End If
 
@@ -1142,19 +1142,19 @@ Public Class Form1
                             If CInt(mat(contatore2, 0)) = giorno And mat(contatore2, 1) = codiceEditta(0) Then
                                 If giorno = CInt(mat(contatore2, 0)) Then
                                     sommaAddenda = mat(contatore2, 2)
-                                    Dim trasformATutto() As String = sommaAddenda.Split(";")
-                                    For contatore3 = 0 To UBound(trasformATutto)
+                                    Dim timbrature() As String = sommaAddenda.Split(";")
+                                    For contatore3 = 0 To UBound(timbrature)
                                         If CheckBox7.Checked = True Then
-                                            If Not trasformATutto(contatore3).IndexOf(".") = -1 Then
-                                                Dim ttt() As String = trasformATutto(contatore3).Split(".")
+                                            If Not timbrature(contatore3).IndexOf(".") = -1 Then
+                                                Dim ttt() As String = timbrature(contatore3).Split(".")
                                                 app(contatore5, 4 + contatore3) = ttt(0) & "." & ttt(1) & ".00"
 
                                             Else
-                                                Dim ttt() As String = trasformATutto(contatore3).Split(":")
+                                                Dim ttt() As String = timbrature(contatore3).Split(":")
                                                 app(contatore5, 4 + contatore3) = ttt(0) & ":" & ttt(1) & ":00"
                                             End If
                                         Else
-                                            app(contatore5, 4 + contatore3) = trasformATutto(contatore3)
+                                            app(contatore5, 4 + contatore3) = timbrature(contatore3)
                                         End If
 
 
@@ -1165,7 +1165,7 @@ Public Class Form1
                                     app(contatore5, 2) = codiceEditta(2)
                                     app(contatore5, 3) = giorno & "/" & ComboBox2.Text & "/" & ComboBox1.Text
                                     If Not motivoAdditionale = "" Then
-                                        appCodice(contatore5) = motivoAdditionale
+                                        appOpzionale(contatore5) = motivoAdditionale
                                     End If
                                     contatore5 = contatore5 + 1
                                 End If
@@ -1200,10 +1200,10 @@ Public Class Form1
             Dim contatore6 As Short = contatore5
             Dim tot As String
             scriviFile.WriteLine(rigaDaScrivere)
-            Dim aggspecifico As String = ""
+            Dim totMese As String = ""
             Dim sett As String = ""
             Dim lastcodice As String = ""
-            Dim totspec As String = ""
+            Dim costo As String = ""
             For contatore2 = 0 To UBound(app)
                 rigaDaScrivere = ""
                 Dim passato As Short = 0
@@ -1220,18 +1220,18 @@ Public Class Form1
                 tot = "0"
                 'qui sotto decido se son stati riempiti 10 campi o meno o altro
                 If app(contatore2, 2) = "Totale mese" Then
-                    'usare aggspecifico
+                    'usare totMese
                     If CheckBox9.Checked = True Then
                         ' The monthly row takes the previous row's code for its cost and Opzionale
                         ' values.
-                        totspec = calcolacosto(aggspecifico, app(contatore2 - 1, 1))
-                        rigaDaScrivere = ";Totale mese;;;;;;;;;;" & aggspecifico & ";" & totspec & ";" & categor & ";" & appCodice(contatore2 - 1)
+                        costo = calcolacosto(totMese, app(contatore2 - 1, 1))
+                        rigaDaScrivere = ";Totale mese;;;;;;;;;;" & totMese & ";" & costo & ";" & categor & ";" & appOpzionale(contatore2 - 1)
 
                     Else
-                        rigaDaScrivere = ";Totale mese;;;;;;;;;;" & aggspecifico
+                        rigaDaScrivere = ";Totale mese;;;;;;;;;;" & totMese
                     End If
 
-                    aggspecifico = ""
+                    totMese = ""
                 Else
                     If passato = 6 Then
                         tot = calcola(app(contatore2, 4), app(contatore2, 5), "", "", "", "", "", "")
@@ -1254,8 +1254,8 @@ Public Class Form1
                     If Not tot = "0" Then
 
                         If CheckBox9.Checked = True Then
-                            totspec = calcolacosto(tot, app(contatore2, 1))
-                            rigaDaScrivere = rigaDaScrivere & tot & ";" & totspec & ";" & categor & ";" & appCodice(contatore2)
+                            costo = calcolacosto(tot, app(contatore2, 1))
+                            rigaDaScrivere = rigaDaScrivere & tot & ";" & costo & ";" & categor & ";" & appOpzionale(contatore2)
 
                         Else
                             rigaDaScrivere = rigaDaScrivere & tot
@@ -1263,50 +1263,50 @@ Public Class Form1
                         End If
                         ' Every row with a total feeds the monthly running sum written on the next
                         ' "Totale mese" row.
-                        aggspecifico = aggTotMese(aggspecifico, tot)
+                        totMese = aggTotMese(totMese, tot)
                         If CheckBox8.Checked = True Then
-                            Dim valorediritorno As Short = 0
+                            Dim giornoSettimana As Short = 0
                             Dim dataint As Date
                             Try
                                 dataint = CDate(app(contatore2, 3))
                                 ' DayOfWeek gives Sunday as 0. It is remapped to 7 so that
                                 ' settimanali(1) to (7) run from Monday to Sunday.
-                                valorediritorno = CInt(dataint.DayOfWeek)
-                                If valorediritorno = 0 Then
-                                    valorediritorno = 7
+                                giornoSettimana = CInt(dataint.DayOfWeek)
+                                If giornoSettimana = 0 Then
+                                    giornoSettimana = 7
 
                                 End If
                                 ' The "#" prefix of the weekday marks rows that carry weekly data;
                                 ' Button9 splits on it.
-                                rigaDaScrivere = rigaDaScrivere & ";" & settimanali(valorediritorno)
+                                rigaDaScrivere = rigaDaScrivere & ";" & settimanali(giornoSettimana)
                                 sett = aggTotMese(sett, tot)
                             Catch ex As Exception
 
                             End Try
 
                             If Not sett = "" Then
-                                Dim valorediritorno2 As Short = 0
-                                Dim totsettimanale2 As Date
+                                Dim giornoSuccessivo As Short = 0
+                                Dim dataSuccessiva As Date
                                 Dim intervallo As TimeSpan
                                 Try
 
-                                    totsettimanale2 = CDate(app(contatore2 + 1, 3))
-                                    valorediritorno2 = CInt(totsettimanale2.DayOfWeek)
-                                    If valorediritorno2 = 0 Then
-                                        valorediritorno2 = 7
+                                    dataSuccessiva = CDate(app(contatore2 + 1, 3))
+                                    giornoSuccessivo = CInt(dataSuccessiva.DayOfWeek)
+                                    If giornoSuccessivo = 0 Then
+                                        giornoSuccessivo = 7
                                     End If
                                 Catch ex As Exception
 
                                 End Try
 
-                                ' If the next row's date does not parse, valorediritorno2 stays 0,
+                                ' If the next row's date does not parse, giornoSuccessivo stays 0,
                                 ' so the week is flushed below.
-                                intervallo = totsettimanale2.Subtract(dataint)
+                                intervallo = dataSuccessiva.Subtract(dataint)
                                 ' The week closes in any of three cases: the next row's weekday is
                                 ' not later than this one (e.g. Friday 5 followed by Monday 1),
                                 ' seven or more days separate the rows, or the next row belongs to
                                 ' another employee.
-                                If valorediritorno >= valorediritorno2 Then
+                                If giornoSettimana >= giornoSuccessivo Then
                                     rigaDaScrivere = rigaDaScrivere & ";" & sett
                                     sett = ""
                                 ElseIf intervallo.TotalDays >= 7 Then
@@ -1351,7 +1351,7 @@ Public Class Form1
                 ' 0 and 1 the look-back index is negative, and the exception is ignored.
                 Try
                     If app(contatore2, 1) = "" Then
-                        If app(contatore2 - 1, 1) = emiss And app(contatore2 - 2, 1) = emiss Then
+                        If app(contatore2 - 1, 1) = ultimoCodice And app(contatore2 - 2, 1) = ultimoCodice Then
                             Exit For
                         End If
                     End If
@@ -1383,20 +1383,20 @@ Public Class Form1
         Dim tot As Double
         tot = trasforma(ore)
         Dim file As String = TextBox1.Text
-        Dim qsqll As String = "SELECT * FROM [Elenco] WHERE Codice = '" & Replace(codicelav, "'", "''") & "'"
+        Dim query As String = "SELECT * FROM [Elenco] WHERE Codice = '" & Replace(codicelav, "'", "''") & "'"
         Dim ds As DataSet
 
-        ds = GestioneDB.Seleziona(qsqll, file & "\db.s3db", "")
+        ds = GestioneDB.Seleziona(query, file & "\db.s3db", "")
         Try
             ' The category is also left in categor, which creaCsv reads right after this call.
             categor = ds.Tables(0).Rows(0).Item(4).ToString()
 
-            Dim qqqq As String = "SELECT * FROM [Costi] WHERE Categoria = '" & Replace(ds.Tables(0).Rows(0).Item(4).ToString, "'", "''") & "'"
+            Dim queryCosti As String = "SELECT * FROM [Costi] WHERE Categoria = '" & Replace(ds.Tables(0).Rows(0).Item(4).ToString, "'", "''") & "'"
 
-            Dim dds As DataSet
-            dds = GestioneDB.Seleziona(qqqq, file & "\db.s3db", "")
+            Dim dsCosti As DataSet
+            dsCosti = GestioneDB.Seleziona(queryCosti, file & "\db.s3db", "")
 
-            tot = tot * (dds.Tables(0).Rows(0).Item(1).ToString)
+            tot = tot * (dsCosti.Tables(0).Rows(0).Item(1).ToString)
             tot = tot / 3600
             Return Math.Round(tot, 2)
         Catch ex As Exception
@@ -1484,7 +1484,7 @@ Public Class Form1
         Dim nomefile As String
         Dim contatore As Short
 
-        Dim mstring As String
+        Dim rigaCommessa As String
         If My.Computer.FileSystem.DirectoryExists(pathcommessa) Then
             ' Every file in Commesse is a job order named after the file. Only lines containing
             ' the selected "MM/yyyy" are kept, prefixed with that name.
@@ -1496,12 +1496,12 @@ Public Class Form1
                 nomefile = nomefile.Replace(".csv", "")
                 Do
                     ReDim Preserve ricomposto(contresto)
-                    Dim mstrind As Integer
-                    mstring = leggi.ReadLine
-                    If mstring Is Nothing Then Exit Do
-                    mstrind = mstring.IndexOf(ComboBox2.Text & "/" & ComboBox1.Text)
-                    If Not mstrind = -1 Then
-                        ricomposto(contresto) = nomefile & ";" & mstring
+                    Dim posizione As Integer
+                    rigaCommessa = leggi.ReadLine
+                    If rigaCommessa Is Nothing Then Exit Do
+                    posizione = rigaCommessa.IndexOf(ComboBox2.Text & "/" & ComboBox1.Text)
+                    If Not posizione = -1 Then
+                        ricomposto(contresto) = nomefile & ";" & rigaCommessa
                         contresto = contresto + 1
 
                     End If
@@ -1526,29 +1526,29 @@ Public Class Form1
             rigaLetta = leggiTotali.ReadLine
             Dim temp() As String = rigaLetta.Split(";")
             rigaDaScrivere = temp(0) & ";" & temp(1) & ";" & temp(2)
-            Dim totok As String
+            Dim totGiorno As String
             'calcolo tot ore
-            totok = (calcola(temp(3), temp(4), temp(5), temp(6), temp(7), temp(8), temp(9), temp(10)))
-            rigaDaScrivere = rigaDaScrivere & ";" & totok
+            totGiorno = (calcola(temp(3), temp(4), temp(5), temp(6), temp(7), temp(8), temp(9), temp(10)))
+            rigaDaScrivere = rigaDaScrivere & ";" & totGiorno
             Try
                 For i = 0 To UBound(ricomposto)
-                    Dim tempodatanotvuoto() As String = ricomposto(i).Split(";")
+                    Dim campiCommessa() As String = ricomposto(i).Split(";")
                     ' After the prefix, field 1 of a job line is the employee code and field 2 the
                     ' date. Fields 3 onward hold 2, 4, 6 or 8 stamps.
-                    If dateuguali(temp(2), tempodatanotvuoto(2)) = True And tempodatanotvuoto(1) = temp(0) Then
+                    If dateuguali(temp(2), campiCommessa(2)) = True And campiCommessa(1) = temp(0) Then
                         'inserisco
-                        Dim fff As String = "0"
+                        Dim totCommessa As String = "0"
                         'provo a vedere quali sono gli elementi piu significativi
-                        If UBound(tempodatanotvuoto) = 4 Then
-                            fff = (calcola(tempodatanotvuoto(3), tempodatanotvuoto(4), "", "", "", "", "", ""))
-                        ElseIf UBound(tempodatanotvuoto) = 6 Then
-                            fff = (calcola(tempodatanotvuoto(3), tempodatanotvuoto(4), tempodatanotvuoto(5), tempodatanotvuoto(6), "", "", "", ""))
-                        ElseIf UBound(tempodatanotvuoto) = 8 Then
-                            fff = (calcola(tempodatanotvuoto(3), tempodatanotvuoto(4), tempodatanotvuoto(5), tempodatanotvuoto(6), tempodatanotvuoto(7), tempodatanotvuoto(8), "", ""))
-                        ElseIf UBound(tempodatanotvuoto) = 10 Then
-                            fff = (calcola(tempodatanotvuoto(3), tempodatanotvuoto(4), tempodatanotvuoto(5), tempodatanotvuoto(6), tempodatanotvuoto(7), tempodatanotvuoto(8), tempodatanotvuoto(9), tempodatanotvuoto(10)))
+                        If UBound(campiCommessa) = 4 Then
+                            totCommessa = (calcola(campiCommessa(3), campiCommessa(4), "", "", "", "", "", ""))
+                        ElseIf UBound(campiCommessa) = 6 Then
+                            totCommessa = (calcola(campiCommessa(3), campiCommessa(4), campiCommessa(5), campiCommessa(6), "", "", "", ""))
+                        ElseIf UBound(campiCommessa) = 8 Then
+                            totCommessa = (calcola(campiCommessa(3), campiCommessa(4), campiCommessa(5), campiCommessa(6), campiCommessa(7), campiCommessa(8), "", ""))
+                        ElseIf UBound(campiCommessa) = 10 Then
+                            totCommessa = (calcola(campiCommessa(3), campiCommessa(4), campiCommessa(5), campiCommessa(6), campiCommessa(7), campiCommessa(8), campiCommessa(9), campiCommessa(10)))
                         End If
-                        rigaDaScrivere = rigaDaScrivere & ";" & tempodatanotvuoto(0) & ";" & fff
+                        rigaDaScrivere = rigaDaScrivere & ";" & campiCommessa(0) & ";" & totCommessa
                     End If
 
                 Next

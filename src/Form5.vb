@@ -187,8 +187,7 @@ Public Class Form5
     ''' <summary>
     ''' Separator ritrasforma puts between hours, minutes and seconds.
     ''' </summary>
-    Private separatoree As String = ":"
-    Private datasette As Data.DataSet
+    Private separatore As String = ":"
 
     ''' <summary>
     ''' Writes the summary to Application.StartupPath\Riepiloghi\ with the start year and month as
@@ -322,23 +321,22 @@ Public Class Form5
 uscita:
 
 
-            Dim lRigA As Int16
+            Dim primaVuota As Int16
             ' False means the summary file is overwritten, not appended.
-            Dim writert As New IO.StreamWriter(Application.StartupPath & "\Riepiloghi\" & ComboBox1.Text & ComboBox2.Text & ".csv", False)
+            Dim scriviFile As New IO.StreamWriter(Application.StartupPath & "\Riepiloghi\" & ComboBox1.Text & ComboBox2.Text & ".csv", False)
             ' Header names four entry/exit pairs plus the total.
-            Dim iopo As String = "CODICE;Nominativo;DATA;ENTRATA1;USCITA1;ENTRATA2;USCITA2;ENTRATA3;USCITA3;ENTRATA4;USCITA4;TOT"
-            Dim bbb As Int16 = chiavep
-            writert.WriteLine(iopo)
+            Dim rigaDaScrivere As String = "CODICE;Nominativo;DATA;ENTRATA1;USCITA1;ENTRATA2;USCITA2;ENTRATA3;USCITA3;ENTRATA4;USCITA4;TOT"
+            scriviFile.WriteLine(rigaDaScrivere)
             Dim totMese As String = ""
             Dim dataMese As String = ""
 
             For chiavep = 0 To 10000
-                iopo = ""
-                lRigA = 0
+                rigaDaScrivere = ""
+                primaVuota = 0
                 For chiCont = 1 To 12
-                    iopo = iopo & riga(chiavep, chiCont) & ";"
-                    If riga(chiavep, chiCont) = "" And lRigA = 0 Then
-                        lRigA = chiCont
+                    rigaDaScrivere = rigaDaScrivere & riga(chiavep, chiCont) & ";"
+                    If riga(chiavep, chiCont) = "" And primaVuota = 0 Then
+                        primaVuota = chiCont
                     End If
                 Next
                 Dim totaleGGStringa As String = "0"
@@ -346,38 +344,38 @@ uscita:
 
                     ' The month total row carries the sum gathered so far, then restarts it for
                     ' the next block.
-                    iopo = ";Totale mese;;;;;;;;;;" & totMese
+                    rigaDaScrivere = ";Totale mese;;;;;;;;;;" & totMese
                     totMese = ""
                 Else
-                    If lRigA = 6 Then
-                    ElseIf lRigA = 8 Then
+                    If primaVuota = 6 Then
+                    ElseIf primaVuota = 8 Then
                         GoTo arrTot
-                    ElseIf lRigA = 10 Then
+                    ElseIf primaVuota = 10 Then
 arrTot:
-                    ElseIf lRigA = 12 Then
+                    ElseIf primaVuota = 12 Then
                     End If
                     If totaleGGStringa = "0" = False Then
-                        iopo = iopo & totaleGGStringa
+                        rigaDaScrivere = rigaDaScrivere & totaleGGStringa
                         totMese = Form1.aggTotMese(totMese, totaleGGStringa)
                     Else
-                        If iopo.IndexOf(";;;;;;;;;;") <> -1 Then
-                            iopo = iopo & "Riposo"
+                        If rigaDaScrivere.IndexOf(";;;;;;;;;;") <> -1 Then
+                            rigaDaScrivere = rigaDaScrivere & "Riposo"
                         Else
-                            iopo = iopo & "0"
+                            rigaDaScrivere = rigaDaScrivere & "0"
                         End If
                     End If
                 End If
 
                 'scrivo la riga
-                Dim posp As Int16 = iopo.IndexOf(";")
+                Dim posp As Int16 = rigaDaScrivere.IndexOf(";")
                 If posp <> 0 Then
-                    writert.WriteLine(iopo)
-                ElseIf iopo.IndexOf("Totale mese") <> 0 And iopo <> ";;;;;;;;;;;0" And iopo <> ";;;;;;;;;;;;Riposo" Then
-                    writert.WriteLine(iopo)
+                    scriviFile.WriteLine(rigaDaScrivere)
+                ElseIf rigaDaScrivere.IndexOf("Totale mese") <> 0 And rigaDaScrivere <> ";;;;;;;;;;;0" And rigaDaScrivere <> ";;;;;;;;;;;;Riposo" Then
+                    scriviFile.WriteLine(rigaDaScrivere)
                 End If
             Next
 
-            writert.Close()
+            scriviFile.Close()
         Catch ex As Exception
             Form2.Show()
             Form2.TextBox1.Text = "Errore :" & ex.ToString
@@ -579,7 +577,7 @@ arrTot:
         If totaleH.Length = 1 Then
             totaleH = "0" & totaleH
         End If
-        Return totaleH & separatoree & totaleM & separatoree & totaleS
+        Return totaleH & separatore & totaleM & separatore & totaleS
     End Function
 
     ''' <summary>

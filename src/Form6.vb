@@ -1,5 +1,5 @@
 Public Class Form6
-    Private anniset As DataSet
+    Private datiCosti As DataSet
     Dim nomeTabella As String = "Costi"
     Dim destinazione As String
     Private Sub Form6_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -26,8 +26,8 @@ Public Class Form6
 
     Public Sub aggiorna()
         Try
-            anniset = GestioneDB.Seleziona("SELECT * FROM [" & nomeTabella & "]", destinazione & "\db.s3db", "")
-            DataGridView1.DataSource = anniset.Tables(0)
+            datiCosti = GestioneDB.Seleziona("SELECT * FROM [" & nomeTabella & "]", destinazione & "\db.s3db", "")
+            DataGridView1.DataSource = datiCosti.Tables(0)
             DataGridView1.AutoResizeColumns()
         Catch ex As Exception
         End Try
@@ -66,8 +66,8 @@ Public Class Form6
         Dim i As Int16
         Dim trovato As Boolean = False
         Try
-            For i = 0 To anniset.Tables(0).Rows.Count - 1
-                If anniset.Tables(0).Rows(i).Item(0) = CategoriaTextBox.Text Then
+            For i = 0 To datiCosti.Tables(0).Rows.Count - 1
+                If datiCosti.Tables(0).Rows(i).Item(0) = CategoriaTextBox.Text Then
                     trovato = True
                 End If
             Next
