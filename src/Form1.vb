@@ -448,7 +448,7 @@ Public Class Form1
             ' elen returns Nothing only when Elenco.csv cannot be read. The record is then dropped
             ' and causPrec is left unchanged.
             If ArrayRighe Is Nothing Then
-                GoTo 17
+                GoTo fine
             End If
             ' Codes not found in Elenco.csv come back as "niente", and their records are ignored.
             If ArrayRighe(0) = "niente" Then
@@ -623,7 +623,7 @@ Public Class Form1
             MsgBox(ex.ToString)
 
         End Try
-17:
+fine:
     End Sub
 
     ''' <summary>
@@ -667,15 +667,15 @@ Public Class Form1
 
             Else
                 MsgBox("La cartella 'Giorni Presenze' selezionata non è corretta")
-                GoTo 12
+                GoTo fine
             End If
             If TreeView1.Nodes.Count = 0 Then
                 MsgBox("Non sono presenti nominativi da selezionare")
-                GoTo 12
+                GoTo fine
             End If
             If ComboBox1.Text = "" Or ComboBox2.Text = "" Then
                 MsgBox("Selezionare anno e mese del periodo da riepilogare")
-                GoTo 12
+                GoTo fine
             End If
             Dim i As Integer
             Dim contcheck As Short = 0
@@ -686,7 +686,7 @@ Public Class Form1
             Next
             If contcheck = 0 Then
                 MsgBox("Selezionare almeno un nominativo")
-                GoTo 12
+                GoTo fine
             End If
             If CheckBox3.Checked = True Then
                 recuperaCriptati()
@@ -955,7 +955,7 @@ Public Class Form1
             Form2.Show()
             Form2.TextBox1.Text = "Errore :" & ex.ToString
         End Try
-12:
+fine:
         ' Reached both on success and on each validation failure. After an encrypted replay
         ' TextBox1 points at the local copy, and imposta restores the saved folder.
         If CheckBox3.Checked = True Then
@@ -1038,15 +1038,15 @@ Public Class Form1
 
             Else
                 MsgBox("La cartella 'Giorni Presenze' selezionata non è corretta")
-                GoTo 12
+                GoTo fine
             End If
             If TreeView1.Nodes.Count = 0 Then
                 MsgBox("Non sono presenti nominativi da selezionare")
-                GoTo 12
+                GoTo fine
             End If
             If ComboBox1.Text = "" Or ComboBox2.Text = "" Then
                 MsgBox("Selezionare anno e mese del periodo da riepilogare")
-                GoTo 12
+                GoTo fine
             End If
             Dim i As Integer
             Dim contcheck As Short = 0
@@ -1057,7 +1057,7 @@ Public Class Form1
             Next
             If contcheck = 0 Then
                 MsgBox("Selezionare almeno un nominativo")
-                GoTo 12
+                GoTo fine
             End If
             If CheckBox3.Checked = True Then
                 recuperaCriptati()
@@ -1365,7 +1365,7 @@ Public Class Form1
             Form2.Show()
             Form2.TextBox1.Text = "Errore :" & ex.ToString
         End Try
-12:
+fine:
         If CheckBox3.Checked = True Then
             imposta()
         End If

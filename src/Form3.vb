@@ -132,7 +132,6 @@ Public Class Form3
             Form2.Show()
             Form2.TextBox1.Text = "Errore :" + ex.ToString
         End Try
-12:
     End Sub
 
     Private Sub Form3_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
