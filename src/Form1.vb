@@ -115,7 +115,7 @@ Public Class Form1
                 Registr.Show()
                 ' Registr is shown in every trial case. TextBox4 receives "si" only when the trial
                 ' has expired.
-                Registr.TextBox4.Text = motivo.ToString
+                Registr.TextBox4.Text = motivo
                 Registr.TextBox1.Text = tempopassato.TotalDays.ToString
                 Registr.TextBox2.Text = creaCodice(My.Computer.FileSystem.GetDirectoryInfo(Application.StartupPath).CreationTime.ToString)
 
@@ -301,7 +301,7 @@ Public Class Form1
                     riga = Module1.RijndaelSimple.Decrypt(cript, "PASSPHRASE_PLACEHOLDER", "SALT_PLACEHOLDER", "SHA1", 2, "IV_PLACEHOLDER16", 256)
                     mese = riga.Substring(12, 2)
                     giorno = riga.Substring(10, 2)
-                    anno = (riga.Substring(14, 4))
+                    anno = riga.Substring(14, 4)
 
                     ' Rebuilds the record so positions 10–17 hold year, month and day in that
                     ' order. The time follows at 18–21 and the state at 22. The month filter below
@@ -420,7 +420,7 @@ Public Class Form1
             ' The time is written with the installed UI culture's time separator, so "0730"
             ' becomes "07:30:00" or "07.30.00". Ore2Double2, trasforma and trasforma2 accept
             ' either separator.
-            If System.Globalization.CultureInfo.InstalledUICulture.DateTimeFormat.TimeSeparator.ToString = "." Then
+            If System.Globalization.CultureInfo.InstalledUICulture.DateTimeFormat.TimeSeparator = "." Then
                 cOra = cOra.Substring(0, 2) & "." & cOra.Substring(2, 2) & ".00"
             Else
                 cOra = cOra.Substring(0, 2) & ":" & cOra.Substring(2, 2) & ":00"
@@ -443,8 +443,6 @@ Public Class Form1
             Dim ArrayRighe() As String = elen(ccod)
             Dim trovato As Boolean = False
             Dim giaessente As Boolean = False
-            Dim headerTrovato As String = ""
-            Dim headerTrovatoIstesso As String = ""
             ' elen returns Nothing only when Elenco.csv cannot be read. The record is then dropped
             ' and causPrec is left unchanged.
             If ArrayRighe Is Nothing Then
@@ -454,10 +452,6 @@ Public Class Form1
             If ArrayRighe(0) = "niente" Then
 
             Else
-                If ArrayRighe(0) = ccod Then
-
-                    headerTrovatoIstesso = ArrayRighe(1).ToString
-                End If
                 If Not Directory.Exists(cartella & Path.DirectorySeparatorChar & data.Year & "-" & cMese) Then
                     System.IO.Directory.CreateDirectory(cartella & Path.DirectorySeparatorChar & data.Year & "-" & cMese)
                 End If
@@ -477,7 +471,7 @@ Public Class Form1
                     Dim numRiga As String
                     trovato = False
                     For i = 0 To arrayrighePrecedenti.Length - 2
-                        rigaPrecedentelocale = arrayrighePrecedenti(i).ToString
+                        rigaPrecedentelocale = arrayrighePrecedenti(i)
                         numRiga = rigaPrecedentelocale.Substring(0, rigaPrecedentelocale.IndexOf(";"))
                         If numRiga.Contains(ccod) Then
                             trovato = True
@@ -569,7 +563,7 @@ Public Class Form1
 
                     For i = 0 To arrayrigheFile.Length - 2
 
-                        rigaDaControllare = arrayrigheFile(i).ToString
+                        rigaDaControllare = arrayrigheFile(i)
                         numRiga = rigaDaControllare.Substring(0, rigaDaControllare.IndexOf(";"))
                         If numRiga.Contains(ccod) Then
                             trovato2 = True
@@ -696,7 +690,6 @@ fine:
             Dim contatore As Integer
             ' One row per day-file line, sized for 31 days for every employee in the list.
             Dim mat(31 * TreeView1.Nodes.Count, 2) As String
-            Dim app(30) As String
             contatore = 0
             For giorno = CInt(ComboBox3.Text) To CInt(ComboBox4.Text)
                 If My.Computer.FileSystem.FileExists(TextBox1.Text & "\" & ComboBox1.Text & "-" & ComboBox2.Text & "\" & giorno & ".csv") Then
@@ -726,7 +719,7 @@ fine:
                 My.Computer.FileSystem.CopyFile(Application.StartupPath & "\Facsimile\FacSimile.xls", Application.StartupPath & "\Riepiloghi\" & ComboBox1.Text & ComboBox2.Text & ".xls", True)
             End If
 
-            Dim objApp As Excel.Application = CType(CreateObject("Excel.Application"), Excel.Application)
+            Dim objApp As Excel.Application = CreateObject("Excel.Application")
             objApp.Visible = True
             Dim objBook As Excel.Workbook = objApp.Workbooks.Open(Application.StartupPath & "\Riepiloghi\" & ComboBox1.Text & ComboBox2.Text & ".xls")
 
@@ -1062,17 +1055,11 @@ fine:
             If CheckBox3.Checked = True Then
                 recuperaCriptati()
             End If
-            Dim finoalgiorno As Short
-            Dim lunghezza As Boolean = False
-            If CheckBox4.Checked = True Then
-                lunghezza = True
-            End If
             Dim giorno As Short
             Dim contatore As Long
             ' mat holds one row per day-file line: the day, the employee code, and the remaining
             ' "time;time;..." text. Rows are filled from 0, and the first empty row marks the end.
             Dim mat(31 * TreeView1.Nodes.Count, 2) As String
-            Dim appGiorni(30) As String
             contatore = 0
             For giorno = CInt(ComboBox3.Text) To CInt(ComboBox4.Text)
                 If My.Computer.FileSystem.FileExists(TextBox1.Text & "\" & ComboBox1.Text & "-" & ComboBox2.Text & "\" & giorno & ".csv") Then
@@ -1097,7 +1084,6 @@ fine:
             'fino a qua, unica divergenza sta nel mandare in excel tutto in una riga
 
             Dim contatore2 As Int16
-            Dim contatore4 As Int16
             Dim sommaAddenda As String
             Dim contatore3 As Int16
             ' app is indexed like the output: column 1 is the code, 2 the name, 3 the date, and 4
@@ -1197,7 +1183,6 @@ fine:
             If CheckBox9.Checked = True Then
                 rigaDaScrivere = rigaDaScrivere & ";COSTO;Categoria;Opzionale"
             End If
-            Dim contatore6 As Short = contatore5
             Dim tot As String
             scriviFile.WriteLine(rigaDaScrivere)
             Dim totMese As String = ""
@@ -1858,7 +1843,7 @@ fine:
         If hh.Length = 1 Then
             hh = "0" & hh
         End If
-        If System.Globalization.CultureInfo.InstalledUICulture.DateTimeFormat.TimeSeparator.ToString = "." Then
+        If System.Globalization.CultureInfo.InstalledUICulture.DateTimeFormat.TimeSeparator = "." Then
             Return hh & "." & mm & "." & ss
         Else
             Return hh & ":" & mm & ":" & ss

@@ -40,7 +40,6 @@ Public Class Form4
     End Sub
 
     Sub aggiornaElenco()
-        Dim i As Short
         Dim riga As String
         Dim strmLettore As System.IO.StreamReader
 
@@ -94,7 +93,6 @@ Public Class Form4
         Dim strmLettore As System.IO.StreamReader
         Dim riga As String
 
-        Dim str() As String
         Dim nomeAChar() As String
         Dim i As Integer
         Dim pos As Integer
@@ -104,7 +102,6 @@ Public Class Form4
         strmLettore = New System.IO.StreamReader(Application.StartupPath & "\Liste\" & ComboBox1.Text & ".txt")
         riga = strmLettore.ReadLine
         strmLettore.Close()
-        str = riga.Split(New Char() {";"c})
 
         For i = 0 To TreeView1.Nodes.Count - 1
             ReDim nomeAChar(2)
@@ -127,7 +124,6 @@ Public Class Form4
 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
         Dim strmScrittore As System.IO.StreamWriter
-        Dim str() As String
         Dim nomeAChar() As String
         Dim i As Short
         Dim riga As String

@@ -26,10 +26,6 @@ Public Class Form5
     Public Sub elencone()
         Try
 
-            Dim cartellaNome As String
-            Dim dt As Data.DataTable
-            cartellaNome = Form1.TextBox1.Text
-            Dim flagElencoTerminato As Boolean = False
             Dim chiContare As Int16 = 0
             Dim chiCont As Int16 = 0
             Dim ricercaElenco(0) As String
@@ -55,7 +51,6 @@ Public Class Form5
                 Exit Sub
             End If
             Dim giorno As String = ""
-            dt = New Data.DataTable
             Dim ds As New Data.DataSet
             ds.DataSetName = "Elenco"
             ds.Tables.Add("Elenco")
@@ -208,7 +203,6 @@ Public Class Form5
                 Exit Sub
             End If
             Dim chiCont As Int16 = 0
-            Dim flagTerminatoElenco As Boolean = False
             Dim ricercaElenco(0) As String
             Dim filepercorso As String = Form1.TextBox1.Text & "\" & "Elenco.csv"
             If My.Computer.FileSystem.FileExists(Form1.TextBox1.Text & "\" & "Elenco.csv") Then
@@ -231,8 +225,6 @@ Public Class Form5
             ' Room for 200001 punch lines across the whole range. Each entry holds the date key,
             ' the code and the rest of the line.
             Dim elencoMesi(200000, 2) As String
-            Dim mese(30) As String
-            Dim chiave As Int16 = 0
             Dim chiavep As Int32 = 0
             Dim flagTerminatoMese As Boolean = False
             Dim meseC As String = ComboBox2.Text
@@ -286,7 +278,6 @@ Public Class Form5
             Dim nominativo(2) As String
             Dim sbloccaSostituzione As Boolean = True
             Dim sostituisci As Boolean = False
-            Dim dataCancella As String = ""
             For chiavep = 0 To letti
                 ' The day is the last part of the date key, as in 2014-03-5.
                 If elencoMesi(chiavep, 0) Like "*-" & chiCont And elencoMesi(chiavep, 1) = nominativo(0) Then
@@ -498,15 +489,11 @@ arrTot:
                 ' in 22:00:00 (79200), out 06:00:00 (21600) gives -57600 + 86400 = 28800, shown as
                 ' "08:00:00". This return comes before the "pari" test on TotGg.
                 TotSec = TotSec + 86400
-                Dim a As String
-                a = ritrasforma(TotSec)
-                Return a
+                Return ritrasforma(TotSec)
             End If
             'SELEZIONA PARI O DISPARI GENERARE TOTALE GIORNALIERO
             If Form1.OddOrEven(TotGg) = "pari" Then
-                Dim a As String
-                a = ritrasforma(TotSec)
-                Return a
+                Return ritrasforma(TotSec)
             Else
                 Return "0"
             End If
@@ -771,31 +758,22 @@ arrTot:
         Codice = CodiceTextBox.Text
         Giorno = GiornoTextBox.Text
         Dim cartellaRiepiloghiPresenze As String = Form1.TextBox1.Text
-        Dim datoggi As Date = Date.Today
-        Dim dataatro As Date = datoggi.AddDays(-1)
-        Dim mesok As String = dataatro.Month
         Mese = MeseTextBox.Text
         If Mese.Length = 1 Then
             Mese = "0" & Mese
-        End If
-        If mesok.Length = 1 Then
-            mesok = "0" & mesok
         End If
         ' Same layout elencone reads: month padded to two digits, day exactly as typed with no
         ' padding.
         Dim cartellaPresenzeMeseAttuale As String = cartellaRiepiloghiPresenze & IO.Path.DirectorySeparatorChar & AnnoTextBox.Text & "-" & Mese & IO.Path.DirectorySeparatorChar & Giorno & ".csv"
         Dim codGiornoEsiste As Boolean = False
-        Dim cancella As Boolean = False
         Dim codGiornoTimbr As String = ""
         Dim riscrittura As String = ""
         Dim riga As Integer
-        Dim giornoDiscorso As String = ""
         Dim ch As Int16
         Dim fileScritto As Boolean = False
         Dim direzione As Integer
         Dim modificato As String
         Dim codiceCE As Boolean
-        Dim rigaSplit() As String
         ' The month folder is created first so the StreamWriter below can create the day file in
         ' it.
         If System.IO.Directory.Exists(cartellaRiepiloghiPresenze & IO.Path.DirectorySeparatorChar & AnnoTextBox.Text & "-" & Mese) Then
@@ -830,7 +808,7 @@ arrTot:
             ' The text ends with a line break, so the last piece of the split holds no line.
             ' Length - 2 leaves it out. A shorter piece aborts the save with nothing written.
             For direzione = 0 To tempo.Length - 2
-                modificato = tempo(direzione).ToString
+                modificato = tempo(direzione)
                 ch = tempo(direzione).Length()
                 If ch <= 1 Then
                     MsgBox("E' presente un errore nel file di timbratura, contattare l'assistenza")
@@ -848,7 +826,6 @@ arrTot:
             Next
             If codGiornoEsiste Then
                 codiceCE = False
-                rigaSplit = modificato.Split(";")
 
                 If codiceCE Then
                     MsgBox("2 timbrature stessa persona in 1 min.")
@@ -933,24 +910,13 @@ arrTot:
             Codice = CodiceTextBox.Text
             Giorno = GiornoTextBox.Text
             Dim cartellaRiepiloghiPresenze As String = Form1.TextBox1.Text
-            Dim datoggi As Date = Date.Today
-            Dim dataatro As Date = datoggi.AddDays(-1)
-            Dim mesok As String = dataatro.Month
             Mese = MeseTextBox.Text
             If Mese.Length = 1 Then
                 Mese = "0" & Mese
             End If
-            If mesok.Length = 1 Then
-                mesok = "0" & mesok
-            End If
             Dim cartellaPresenzeMeseAttuale As String = cartellaRiepiloghiPresenze & IO.Path.DirectorySeparatorChar & AnnoTextBox.Text & "-" & Mese & IO.Path.DirectorySeparatorChar & Giorno & ".csv"
-            Dim codGiornoEsiste As Boolean = False
-            Dim cancella As Boolean = False
-            Dim codGiornoTimbr As String = ""
             Dim riscrittura As String = ""
-            Dim giornoDiscorso As String = ""
             Dim x As Integer
-            Dim fileScritto As Boolean = False
             If System.IO.Directory.Exists(cartellaRiepiloghiPresenze & IO.Path.DirectorySeparatorChar & AnnoTextBox.Text & "-" & Mese) Then
             Else
                 System.IO.Directory.CreateDirectory(cartellaRiepiloghiPresenze & IO.Path.DirectorySeparatorChar & AnnoTextBox.Text & "-" & Mese)

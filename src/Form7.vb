@@ -103,7 +103,6 @@ Public Class Form7
             ds = GestioneDB.Seleziona("Select * from ELENCO WHERE Opzionale = '" & ComboBox1.Text.Replace("'", "''") & "' order by Opzionale", Form1.TextBox1.Text & "\db.s3db", "")
 
             For i As Short = 0 To ds.Tables(0).Rows.Count - 1
-                Dim ins1 As Short = 0
                 For i2 As Short = 0 To Form1.TreeView1.Nodes.Count - 1
                     Dim compare As String()
                     ReDim compare(2)
@@ -120,7 +119,6 @@ Public Class Form7
             ds = New DataSet
             ds = GestioneDB.Seleziona("Select * from ELENCO WHERE Categoria = '" & ComboBox2.Text.Replace("'", "''") & "' order by Categoria", Form1.TextBox1.Text & "\db.s3db", "")
             For i0 As Short = 0 To ds.Tables(0).Rows.Count - 1
-                Dim ins1 As Short = 0
                 For i2 As Short = 0 To Form1.TreeView1.Nodes.Count - 1
                     Dim compare As String()
                     ReDim compare(2)

@@ -1,6 +1,4 @@
 Imports System.Data
-Imports System.Data.OleDb
-Imports System.Data.SqlClient
 
 Module GestioneDB
 
