@@ -8,8 +8,6 @@ Imports Excel = Microsoft.Office.Interop.Excel
 
 Public Class Form1
 
-    Friend arrayT() As String
-
     ''' <summary>
     ''' State character of the last record replayed by esegui; recuperaCriptati clears it.
     ''' </summary>
@@ -123,11 +121,11 @@ Public Class Form1
         End If
 
         Dim rigaLetta As String
-        Dim scrittura As StreamReader
+        Dim lettura As StreamReader
         ' The first line of Impostazioni.txt is the saved folder. If that folder no longer exists,
         ' the three fixed folders are tried in order and the first one found is used.
-        scrittura = New StreamReader(Application.StartupPath & "\Impostazioni.txt")
-        rigaLetta = scrittura.ReadLine
+        lettura = New StreamReader(Application.StartupPath & "\Impostazioni.txt")
+        rigaLetta = lettura.ReadLine
         If My.Computer.FileSystem.DirectoryExists(rigaLetta) Then
             TextBox1.Text = rigaLetta
             aggiornaElenco()
@@ -141,7 +139,7 @@ Public Class Form1
             TextBox1.Text = "C:\Marcatempo Smart\GiorniPresenze"
             aggiornaElenco()
         End If
-        scrittura.Close()
+        lettura.Close()
         ComboBox1.Text = Today.Year
         ' Ordini.txt lines are "key=value", stored in ordini(0, n) and ordini(1, n) for n from 0
         ' to 10. Lines that do not split into two parts, and lines beyond the eleventh, are
@@ -188,9 +186,9 @@ Public Class Form1
     ''' </summary>
     Sub imposta()
         Dim rigaLetta As String
-        Dim scrittura As StreamReader
-        scrittura = New StreamReader(Application.StartupPath & "\Impostazioni.txt")
-        rigaLetta = scrittura.ReadLine
+        Dim lettura As StreamReader
+        lettura = New StreamReader(Application.StartupPath & "\Impostazioni.txt")
+        rigaLetta = lettura.ReadLine
         If My.Computer.FileSystem.DirectoryExists(rigaLetta) Then
             TextBox1.Text = rigaLetta
             aggiornaElenco()
@@ -204,7 +202,7 @@ Public Class Form1
             TextBox1.Text = "C:\Marcatempo Smart\GiorniPresenze"
             aggiornaElenco()
         End If
-        scrittura.Close()
+        lettura.Close()
     End Sub
     ''' <summary>
     ''' Each non-empty Elenco.csv line becomes a node, with ";" shown as " - ". The code and name
@@ -270,12 +268,12 @@ Public Class Form1
         ' From here on TextBox1 points at the local copy, so elen, esegui and the report readers
         ' all work there. imposta restores the saved folder afterwards.
         TextBox1.Text = Application.StartupPath & "\GiorniPresenze"
-        Dim file2 As String = TextBox1.Text & Path.DirectorySeparatorChar & "Riepilogo.txt"
+        Dim fileCriptati As String = TextBox1.Text & Path.DirectorySeparatorChar & "Riepilogo.txt"
         Dim mese As String
         Dim anno As String
 
-        If File.Exists(file2) Then
-            Dim leggiCriptati As New StreamReader(file2)
+        If File.Exists(fileCriptati) Then
+            Dim leggiCriptati As New StreamReader(fileCriptati)
             ReDim ArrayRighe(0)
             contatore = 0
             Try
@@ -314,21 +312,6 @@ Public Class Form1
 
             Loop While Not leggiCriptati.EndOfStream
             leggiCriptati.Close()
-            Dim d As String = ""
-            For contatore = 1 To UBound(ArrayRighe)
-
-                If ArrayRighe(contatore - 1).Substring(22, 1) = "0" Then
-                    If ArrayRighe(contatore).Substring(22, 1) = "0" Then
-                        d = d & ArrayRighe(contatore - 1) & "*;"
-                    End If
-                Else
-                    If ArrayRighe(contatore).Substring(22, 1) = "1" Then
-                        d = d & ArrayRighe(contatore) & "*;"
-                    End If
-                End If
-
-            Next
-
             Dim cMeseAppo As String
             For contatore = 0 To UBound(ArrayRighe)
                 ' Positions 10–15 of the rebuilt record are year and month, so they compare
@@ -404,7 +387,7 @@ Public Class Form1
         Dim cOra As String
         Dim cStato As String
         Dim cartella As String = TextBox1.Text
-        Dim file2, file3 As String
+        Dim fileGiorno, fileGiornoPrec As String
         Dim data As Date
         Dim i As Integer
         Dim rigapass As Integer
@@ -430,7 +413,7 @@ Public Class Form1
             data = CDate(cGiorno & "/" & cMese & "/" & cAnno)
             ' Day file names are not zero-padded ("5.csv"), while the month folder uses the
             ' two-digit month. The report readers build the same names.
-            file2 = cartella & Path.DirectorySeparatorChar & data.Year & "-" & cMese & Path.DirectorySeparatorChar & data.Day & ".csv"
+            fileGiorno = cartella & Path.DirectorySeparatorChar & data.Year & "-" & cMese & Path.DirectorySeparatorChar & data.Day & ".csv"
             Dim dataprecedente As Date = data.AddDays(-1)
             ' Padded to two digits so the previous day's folder name matches the yyyy-MM form used
             ' above.
@@ -438,7 +421,7 @@ Public Class Form1
             If mesePrec.Length = 1 Then
                 mesePrec = "0" & mesePrec
             End If
-            file3 = cartella & Path.DirectorySeparatorChar & dataprecedente.Year & "-" & mesePrec & Path.DirectorySeparatorChar & dataprecedente.Day & ".csv"
+            fileGiornoPrec = cartella & Path.DirectorySeparatorChar & dataprecedente.Year & "-" & mesePrec & Path.DirectorySeparatorChar & dataprecedente.Day & ".csv"
             'controllo che sia nell'elenco
             Dim ArrayRighe() As String = elen(ccod)
             Dim trovato As Boolean = False
@@ -457,11 +440,11 @@ Public Class Form1
                 End If
 
                 'apro il file precedente e controllo che l'ultima entrata sia entro il limite di minuti
-                If File.Exists(file3) = True Then
+                If File.Exists(fileGiornoPrec) = True Then
                     Dim arrayrighePrecedenti() As String
                     Dim rigaPrecedentelocale As String
 
-                    Dim leggiprecedente As New StreamReader(file3)
+                    Dim leggiprecedente As New StreamReader(fileGiornoPrec)
                     Dim contenuto As String
                     contenuto = leggiprecedente.ReadToEnd
                     leggiprecedente.Close()
@@ -527,7 +510,7 @@ Public Class Form1
                                 ' Yesterday's whole file is rewritten with the extended line.
                                 ' giaessente then stops the stamp from also being written to
                                 ' today's file.
-                                Dim scrive As New StreamWriter(file3)
+                                Dim scrive As New StreamWriter(fileGiornoPrec)
                                 scrive.Write(contenuto)
                                 scrive.Close()
                                 giaessente = True
@@ -544,13 +527,13 @@ Public Class Form1
 
                 ' First stamp of the day for anyone, so the file is created with this employee's
                 ' line.
-                If Not File.Exists(file2) And giaessente = False Then
-                    Dim scrive As New StreamWriter(file2)
+                If Not File.Exists(fileGiorno) And giaessente = False Then
+                    Dim scrive As New StreamWriter(fileGiorno)
                     scrive.Write(ccod & ";" & cOra & vbCrLf)
                     scrive.Close()
                     rigapass = 1
                 ElseIf giaessente = False Then
-                    Dim leggi As New StreamReader(file2)
+                    Dim leggi As New StreamReader(fileGiorno)
                     Dim contenuto As String
                     contenuto = leggi.ReadToEnd
                     'controlla se ha registrato un intervallo minore di un minuto
@@ -593,7 +576,7 @@ Public Class Form1
                             rigapass = 0
                         Else
                             contenuto = contenuto.Replace(rigaDaControllare, rigaDaControllare & ";" & cOra)
-                            Dim riscrive As New StreamWriter(file2)
+                            Dim riscrive As New StreamWriter(fileGiorno)
                             riscrive.Write(contenuto)
                             riscrive.Close()
                             rigapass = i
@@ -602,7 +585,7 @@ Public Class Form1
                     Else
                         ' The employee is not yet in today's file, so a new line is appended after
                         ' the existing content, which already ends with a line break.
-                        Dim scrive2 As New StreamWriter(file2)
+                        Dim scrive2 As New StreamWriter(fileGiorno)
                         scrive2.Write(contenuto & ccod & ";" & cOra & vbCrLf)
                         scrive2.Close()
                         rigapass = 1
@@ -1960,8 +1943,8 @@ fine:
         conta = 0
         cont = 0
         Dim lav As String = ""
-        Dim ultimo As Boolean
-        ultimo = False
+        Dim settimanale As Boolean
+        settimanale = False
         Dim ss() As String
 
         Do
@@ -1972,7 +1955,7 @@ fine:
             ' next-to-last field. The part after it is "Day;weekly total" when a week closed on
             ' that row.
             If Not rigaLetta.IndexOf("#") = -1 Then
-                ultimo = True
+                settimanale = True
                 ss = rigaLetta.Split("#")
                 ttt = ss(0).Split(";")
 
@@ -1988,7 +1971,7 @@ fine:
                     End If
                     ' Once a "#" row has been seen, each employee gets two rows: the name row and
                     ' the "Tot. sett." row.
-                    If ultimo = True Then
+                    If settimanale = True Then
                         conta = conta + 2
                         lav = ttt(1)
                         app(conta, 0) = ttt(1)
@@ -2002,7 +1985,7 @@ fine:
                 End If
                 Dim primoSplit() As String = ttt(2).Split("/")
                 Dim numeroGiorno As Short = CInt(primoSplit(0))
-                If ultimo = True Then
+                If settimanale = True Then
                     app(conta, numeroGiorno) = ttt(UBound(ttt) - 1)
                     Dim temp() As String = ss(1).Split(";")
                     If temp.Length = 2 Then
