@@ -50,7 +50,7 @@ Public Class Form5
                 MsgBox("Non è presente il file 'Elenco.csv' nella cartella 'GiorniPresenze' selezionata")
                 Exit Sub
             End If
-            Dim giorno As String = ""
+            Dim nominativo As String = ""
             Dim ds As New Data.DataSet
             ds.DataSetName = "Elenco"
             ds.Tables.Add("Elenco")
@@ -89,23 +89,23 @@ Public Class Form5
                         If linea = "" Or linea = Chr(34) Then
                             Exit Do
                         End If
-                        Dim nominativi() As String = linea.Split(New Char() {";"})
-                        If ((nominativi.Length = 1) AndAlso nominativi(0).IndexOf(";") = -1) Then
+                        Dim campi() As String = linea.Split(New Char() {";"})
+                        If ((campi.Length = 1) AndAlso campi(0).IndexOf(";") = -1) Then
                             Exit Do
                         End If
                         ' The first Elenco line with the same code supplies the name; with none it
                         ' stays empty.
-                        giorno = ""
+                        nominativo = ""
                         For chiContare = 0 To UBound(ricercaElenco)
                             Dim ricerca() As String = Split(ricercaElenco(chiContare), ";")
-                            If ricerca(0) = nominativi(0) Then
-                                giorno = ricerca(1)
+                            If ricerca(0) = campi(0) Then
+                                nominativo = ricerca(1)
                                 Exit For
                             End If
                         Next
                         Dim row(15) As String
-                        row(0) = nominativi(0)
-                        row(1) = giorno
+                        row(0) = campi(0)
+                        row(1) = nominativo
                         row(2) = giornoC
                         row(3) = meseC
                         row(4) = annoC
@@ -120,21 +120,21 @@ Public Class Form5
                         row(13) = ""
                         row(14) = ""
                         row(15) = ""
-                        ' UBound(nominativi) is the number of punch fields after the code. The cap
+                        ' UBound(campi) is the number of punch fields after the code. The cap
                         ' of 11 keeps chiCont + 4 within row(15). An eleventh punch lands in
                         ' row(15) and is then replaced by the total.
-                        Dim chiP As Int16 = UBound(nominativi)
+                        Dim chiP As Int16 = UBound(campi)
                         If chiP > 11 Then
                             chiP = 11
                         End If
                         For chiCont = 1 To chiP
-                            row(chiCont + 4) = nominativi(chiCont)
+                            row(chiCont + 4) = campi(chiCont)
 
                         Next
                         Dim totaleGGStringa As String = "0"
                         ' The total is computed only when Form1.OddOrEven of the punch count
                         ' returns "pari". Otherwise the Totale column stays "0".
-                        If Form1.OddOrEven(UBound(nominativi)) = "pari" Then
+                        If Form1.OddOrEven(UBound(campi)) = "pari" Then
                             totaleGGStringa = calcola(False, False, row(5), row(6), row(7), row(8), row(9), row(10), row(11), row(12), row(13), row(14))
                         Else
                             'dispari
@@ -571,23 +571,23 @@ arrTot:
     ''' Each selection change copies the selected row into the edit boxes.
     ''' </summary>
     Private Sub DataGridView1_SelectionChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DataGridView1.SelectionChanged
-        inserisci3()
+        mostraRigaSelezionata()
     End Sub
-    Public Sub inserisci3()
+    Public Sub mostraRigaSelezionata()
         Try
 
 
             For ri As Int16 = 0 To DataGridView1.ColumnCount - 1
                 ' With no selected row, SelectedRows(0) throws. The empty Catch then leaves the
                 ' boxes as they were.
-                ins1(DataGridView1.Columns(ri).HeaderText, DataGridView1.SelectedRows(0).Cells(ri).Value.ToString)
+                inserisciCampo(DataGridView1.Columns(ri).HeaderText, DataGridView1.SelectedRows(0).Cells(ri).Value.ToString)
             Next
 
         Catch
 
         End Try
     End Sub
-    Public Sub ins1(ByVal nome As String, ByVal testo As String)
+    Public Sub inserisciCampo(ByVal nome As String, ByVal testo As String)
         For Each c As Control In Me.Controls
             ' Each grid column is matched to the control named header text plus "TextBox" (Codice
             ' to CodiceTextBox, Timbr_1 to Timbr_1TextBox). Renaming a column in elencone or a
@@ -757,14 +757,14 @@ arrTot:
         End If
         Codice = CodiceTextBox.Text
         Giorno = GiornoTextBox.Text
-        Dim cartellaRiepiloghiPresenze As String = Form1.TextBox1.Text
+        Dim cartella As String = Form1.TextBox1.Text
         Mese = MeseTextBox.Text
         If Mese.Length = 1 Then
             Mese = "0" & Mese
         End If
         ' Same layout elencone reads: month padded to two digits, day exactly as typed with no
         ' padding.
-        Dim cartellaPresenzeMeseAttuale As String = cartellaRiepiloghiPresenze & IO.Path.DirectorySeparatorChar & AnnoTextBox.Text & "-" & Mese & IO.Path.DirectorySeparatorChar & Giorno & ".csv"
+        Dim fileGiorno As String = cartella & IO.Path.DirectorySeparatorChar & AnnoTextBox.Text & "-" & Mese & IO.Path.DirectorySeparatorChar & Giorno & ".csv"
         Dim codGiornoEsiste As Boolean = False
         Dim codGiornoTimbr As String = ""
         Dim riscrittura As String = ""
@@ -776,20 +776,20 @@ arrTot:
         Dim codiceCE As Boolean
         ' The month folder is created first so the StreamWriter below can create the day file in
         ' it.
-        If System.IO.Directory.Exists(cartellaRiepiloghiPresenze & IO.Path.DirectorySeparatorChar & AnnoTextBox.Text & "-" & Mese) Then
+        If System.IO.Directory.Exists(cartella & IO.Path.DirectorySeparatorChar & AnnoTextBox.Text & "-" & Mese) Then
         Else
-            System.IO.Directory.CreateDirectory(cartellaRiepiloghiPresenze & IO.Path.DirectorySeparatorChar & AnnoTextBox.Text & "-" & Mese)
+            System.IO.Directory.CreateDirectory(cartella & IO.Path.DirectorySeparatorChar & AnnoTextBox.Text & "-" & Mese)
         End If
         riscrittura = ""
 
-        If System.IO.File.Exists(cartellaPresenzeMeseAttuale) = False Then
-            Dim writer As New System.IO.StreamWriter(cartellaPresenzeMeseAttuale)
+        If System.IO.File.Exists(fileGiorno) = False Then
+            Dim writer As New System.IO.StreamWriter(fileGiorno)
             writer.WriteLine(Codice & ";" & a)
             writer.Close()
             fileScritto = True
             riga = 1
         Else
-            Dim reader As New System.IO.StreamReader(cartellaPresenzeMeseAttuale)
+            Dim reader As New System.IO.StreamReader(fileGiorno)
             Dim linea As String
             riscrittura = ""
             Do
@@ -802,20 +802,20 @@ arrTot:
                 riscrittura = riscrittura & linea & vbCrLf
             Loop Until reader.EndOfStream
             reader.Close()
-            Dim tempo() As String = riscrittura.Split(New String() {vbCrLf}, StringSplitOptions.None)
+            Dim righe() As String = riscrittura.Split(New String() {vbCrLf}, StringSplitOptions.None)
             codGiornoEsiste = False
 
             ' The text ends with a line break, so the last piece of the split holds no line.
             ' Length - 2 leaves it out. A shorter piece aborts the save with nothing written.
-            For direzione = 0 To tempo.Length - 2
-                modificato = tempo(direzione)
-                ch = tempo(direzione).Length()
+            For direzione = 0 To righe.Length - 2
+                modificato = righe(direzione)
+                ch = righe(direzione).Length()
                 If ch <= 1 Then
                     MsgBox("E' presente un errore nel file di timbratura, contattare l'assistenza")
                     Exit Sub
                 End If
-                If tempo(direzione).IndexOf(";") <> -1 Then
-                    codGiornoTimbr = tempo(direzione).Substring(0, tempo(direzione).IndexOf(";"))
+                If righe(direzione).IndexOf(";") <> -1 Then
+                    codGiornoTimbr = righe(direzione).Substring(0, righe(direzione).IndexOf(";"))
                     ' The first line whose code field is Codice is the one taken. Exit For
                     ' leaves direzione and modificato on it.
                     If codGiornoTimbr = Codice Then
@@ -832,15 +832,15 @@ arrTot:
                 Else
                     Dim timbr2 As String = Codice & ";" & a
                     ' Only the line found above is replaced.
-                    tempo(direzione) = timbr2
-                    riscrittura = String.Join(vbCrLf, tempo)
+                    righe(direzione) = timbr2
+                    riscrittura = String.Join(vbCrLf, righe)
                     If riscrittura.IndexOf(";") = -1 Then
                         Exit Sub
                     End If
                     ' The collapse runs on the whole file text, so an empty field anywhere in the
                     ' day file is removed too.
                     riscrittura = verificaRiga(riscrittura)
-                    Dim writer2 As New System.IO.StreamWriter(cartellaPresenzeMeseAttuale)
+                    Dim writer2 As New System.IO.StreamWriter(fileGiorno)
                     writer2.Write(riscrittura)
                     writer2.Close()
                     fileScritto = True
@@ -852,7 +852,7 @@ arrTot:
                 If riscrittura <> "" And riscrittura.IndexOf(";") = -1 Then
                     Exit Sub
                 End If
-                Dim writer2 As New System.IO.StreamWriter(cartellaPresenzeMeseAttuale)
+                Dim writer2 As New System.IO.StreamWriter(fileGiorno)
                 writer2.Write(riscrittura & Codice & ";" & a & vbCrLf)
                 writer2.Close()
                 fileScritto = True
@@ -909,26 +909,26 @@ arrTot:
             Dim Giorno As String
             Codice = CodiceTextBox.Text
             Giorno = GiornoTextBox.Text
-            Dim cartellaRiepiloghiPresenze As String = Form1.TextBox1.Text
+            Dim cartella As String = Form1.TextBox1.Text
             Mese = MeseTextBox.Text
             If Mese.Length = 1 Then
                 Mese = "0" & Mese
             End If
-            Dim cartellaPresenzeMeseAttuale As String = cartellaRiepiloghiPresenze & IO.Path.DirectorySeparatorChar & AnnoTextBox.Text & "-" & Mese & IO.Path.DirectorySeparatorChar & Giorno & ".csv"
+            Dim fileGiorno As String = cartella & IO.Path.DirectorySeparatorChar & AnnoTextBox.Text & "-" & Mese & IO.Path.DirectorySeparatorChar & Giorno & ".csv"
             Dim riscrittura As String = ""
             Dim x As Integer
-            If System.IO.Directory.Exists(cartellaRiepiloghiPresenze & IO.Path.DirectorySeparatorChar & AnnoTextBox.Text & "-" & Mese) Then
+            If System.IO.Directory.Exists(cartella & IO.Path.DirectorySeparatorChar & AnnoTextBox.Text & "-" & Mese) Then
             Else
-                System.IO.Directory.CreateDirectory(cartellaRiepiloghiPresenze & IO.Path.DirectorySeparatorChar & AnnoTextBox.Text & "-" & Mese)
+                System.IO.Directory.CreateDirectory(cartella & IO.Path.DirectorySeparatorChar & AnnoTextBox.Text & "-" & Mese)
             End If
 
             riscrittura = ""
-            If System.IO.File.Exists(cartellaPresenzeMeseAttuale) = False Then
+            If System.IO.File.Exists(fileGiorno) = False Then
 
             Else
                 ' Opening without append empties the file at once. Only the rows kept below are
                 ' written back.
-                Dim writer2 As New System.IO.StreamWriter(cartellaPresenzeMeseAttuale)
+                Dim writer2 As New System.IO.StreamWriter(fileGiorno)
                 riscrittura = ""
                 ' The day file is rebuilt only from grid rows for the same day, month and year. It
                 ' therefore keeps only what elencone loaded for that day, minus the row whose code

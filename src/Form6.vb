@@ -91,20 +91,20 @@ Public Class Form6
     End Sub
 
     Private Sub DataGridView1_SelectionChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataGridView1.SelectionChanged
-        inserisci3()
+        mostraRigaSelezionata()
     End Sub
 
-    Public Sub inserisci3()
+    Public Sub mostraRigaSelezionata()
         Dim i As Int16
         Try
             For i = 0 To DataGridView1.ColumnCount - 1
-                ins1(DataGridView1.Columns(i).HeaderText, DataGridView1.SelectedRows(0).Cells(i).Value.ToString)
+                inserisciCampo(DataGridView1.Columns(i).HeaderText, DataGridView1.SelectedRows(0).Cells(i).Value.ToString)
             Next
         Catch ex As Exception
         End Try
     End Sub
 
-    Sub ins1(ByVal nome As String, ByVal testo As String)
+    Sub inserisciCampo(ByVal nome As String, ByVal testo As String)
         For Each C As Control In Controls
             If TypeOf C Is TextBox And C.Name = nome & "TextBox" Then
                 C.Text = testo
