@@ -29,17 +29,17 @@ Public Class Form3
             Else
             End If
             Dim count As Int16 = 0
-            Dim daCercare(0) As String
-            Dim lavoratore(0) As String
+            Dim righeTrovate(0) As String
+            Dim righeCommessa(0) As String
             i = 0
             ' The node text is the file name inside cart. A missing file ends the click with no
             ' message.
             If My.Computer.FileSystem.FileExists(cart + "\" + commessa) Then
                 Dim sr As New StreamReader(cart + "\" + commessa)
                 Do
-                    ReDim Preserve lavoratore(i)
+                    ReDim Preserve righeCommessa(i)
                     Dim linea As String = sr.ReadLine()
-                    lavoratore(i) = linea
+                    righeCommessa(i) = linea
                     i = i + 1
                 Loop While Not sr.EndOfStream
                 sr.Close()
@@ -53,20 +53,20 @@ Public Class Form3
                     ' searched for in the rows, and the name starts at index 9.
                     nomeLavoratore(0) = TreeView2.Nodes(u).Text.Substring(0, 6)
                     nomeLavoratore(2) = TreeView2.Nodes(u).Text.Substring(9)
-                    For riga As Int16 = 0 To UBound(lavoratore)
-                        If lavoratore(riga) IsNot Nothing AndAlso lavoratore(riga).IndexOf(nomeLavoratore(0) + ";") <> -1 Then
-                            ReDim Preserve daCercare(count)
+                    For riga As Int16 = 0 To UBound(righeCommessa)
+                        If righeCommessa(riga) IsNot Nothing AndAlso righeCommessa(riga).IndexOf(nomeLavoratore(0) + ";") <> -1 Then
+                            ReDim Preserve righeTrovate(count)
                             ' Puts the worker name after the code, e.g. "000123;..." becomes
                             ' "000123;Name;...", so every later field moves one column right.
-                            Dim cambio As String = lavoratore(riga).Replace(nomeLavoratore(0) + ";", nomeLavoratore(0) + ";" + nomeLavoratore(2) + ";")
+                            Dim cambio As String = righeCommessa(riga).Replace(nomeLavoratore(0) + ";", nomeLavoratore(0) + ";" + nomeLavoratore(2) + ";")
                             If cambio.IndexOf(vbCrLf) <> -1 Then
-                                daCercare(count) = cambio.Substring(1)
+                                righeTrovate(count) = cambio.Substring(1)
                             Else
-                                daCercare(count) = cambio
+                                righeTrovate(count) = cambio
                             End If
 
                             If cambio.IndexOf(vbCrLf) <> -1 Then
-                                daCercare(count) = cambio.Substring(1)
+                                righeTrovate(count) = cambio.Substring(1)
                             End If
                             count = count + 1
                         End If
@@ -88,13 +88,12 @@ Public Class Form3
             xlWorksheet = xlWorkbook.ActiveSheet
             Dim k2 As Int16 = 2
             Dim numColonne As Int16 = 0
-            For k As Int16 = 0 To UBound(daCercare)
-                ' If no row matched, daCercare(0) stays Nothing and the scan stops there.
-                If daCercare(k) = Nothing Then Exit For
-                Dim prova As String = daCercare(k)
-                Dim lenght As Int16 = UBound(prova.Split(";"))
+            For k As Int16 = 0 To UBound(righeTrovate)
+                ' If no row matched, righeTrovate(0) stays Nothing and the scan stops there.
+                If righeTrovate(k) = Nothing Then Exit For
+                Dim ultimoCampo As Int16 = UBound(righeTrovate(k).Split(";"))
                 ' numColonne ends as the largest field count over all rows, e.g. "a;b;c" counts 3.
-                If numColonne < lenght + 1 Then numColonne = lenght + 1
+                If numColonne < ultimoCampo + 1 Then numColonne = ultimoCampo + 1
             Next
             Dim pariDispari As String = Form1.OddOrEven(numColonne)
             ' An odd count is raised to the next even one, e.g. 5 becomes 6.
@@ -109,12 +108,11 @@ Public Class Form3
                 End If
             Next
             ' Data rows start at sheet row 2, one row per matched line.
-            For k As Int16 = 0 To UBound(daCercare)
-                If daCercare(k) = Nothing Then Exit For
-                Dim prova As String = daCercare(k)
-                Dim provata() As String = prova.Split(";")
-                For m As Int16 = 0 To UBound(provata)
-                    xlWorksheet.Cells(k2, (1 + m)).value = provata(m)
+            For k As Int16 = 0 To UBound(righeTrovate)
+                If righeTrovate(k) = Nothing Then Exit For
+                Dim campi() As String = righeTrovate(k).Split(";")
+                For m As Int16 = 0 To UBound(campi)
+                    xlWorksheet.Cells(k2, (1 + m)).value = campi(m)
                 Next
                 ' Rows of up to 6 columns get the balance in column J, wider rows in column N.
                 ' Signs alternate over the cells to its left, e.g. J = I-H+G-F+E-D.

@@ -80,7 +80,6 @@ Public Class Form7
             Dim txt As String = myfile.ReadLine()
             myfile.Close()
             If txt Is Nothing Then txt = ""
-            Dim arr As String() = txt.Split(New [Char]() {";"c})
             For j = 0 To Form1.TreeView1.Nodes.Count - 1
                 Dim compare As String()
                 ReDim compare(2)
