@@ -1,5 +1,5 @@
 ''' <summary>
-''' Error window; Form3 writes the full exception text into TextBox1.
+''' Error window; Form1, Form3, Form5 and Form6 write the full exception text into TextBox1.
 ''' </summary>
 Public Class Form2
 
